@@ -114,6 +114,17 @@ Public Class DoTestForm
     End Class
 
     Private WithEvents ct As convertthread
+
+    ''' <summary>
+    ''' Runs the conversion on t; Timer1 is started first so a quick ct_OnFinish can stop it.
+    ''' </summary>
+    Private Sub DoConvert(ByVal input As String, ByVal output As String)
+        ct = New convertthread(input, output)
+        t = New Thread(AddressOf ct.Run)
+        started = Date.Now
+        Timer1.Start()
+        t.Start()
+    End Sub
     Const secRun = 30
     ''' <summary>
     ''' This is 200,000,000 bytes of managed heap for the whole process, not just the conversion.

@@ -86,6 +86,26 @@ Public Class convertthread
 
 End Class
 
+    ''' <summary>
+    ''' Starts the conversion of one file on thread t; Timer1_Tick watches it against TimeOut and
+    ''' memToRun from started and StartMemory. Without Viewport Translation (CheckBox5) the
+    ''' drawing keeps its size.
+    ''' </summary>
+    Private Sub DoConvert(ByVal input As String, ByVal output As String)
+        Dim x As Integer = -1
+        Dim y As Integer = -1
+        If CheckBox5.Checked Then
+            x = XViewport
+            y = YViewport
+        End If
+        ct = New convertthread(input, output, StatusBar1, x, y)
+        t = New System.Threading.Thread(AddressOf ct.Run)
+        t.IsBackground = True
+        started = Date.Now
+        StartMemory = GC.GetTotalMemory(False)
+        t.Start()
+    End Sub
+
 
 End Class
 

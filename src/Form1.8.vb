@@ -203,11 +203,11 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub memcombo_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub memcombo_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles memcombo.KeyUp
         autocomplete.AutoCompleteCombo_KeyUp(Me.memcombo, e)
     End Sub
 
-    Private Sub timeoutcombo_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub timeoutcombo_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles timeoutcombo.KeyUp
         autocomplete.AutoCompleteCombo_KeyUp(Me.timeoutcombo, e)
     End Sub
 
@@ -431,7 +431,7 @@ Partial Public Class Form1
         activ.ShowDialog()
         ' A non-empty activate._sign after the dialog closes is taken as success. The menu item is
         ' then hidden so activation cannot be repeated.
-        If activate._sign <> "" Then
+        If VBCGM.activate._sign <> "" Then
             MenuItem30.Visible = False
             QACTIVATED = True
         End If

@@ -174,6 +174,12 @@ Partial Public Class Form1
 
     End Sub
 
+    Private Sub MenuItem6_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem6.Activate
+        Dim myform As New edithyperlinks(TreeView1.SelectedNode.Tag)
+        myform.ShowDialog()
+        myform.Dispose()
+    End Sub
+
     Private Sub MenuItem20_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles old_MenuItem20.Activate
         Dim filename As String
 
@@ -469,6 +475,7 @@ Partial Public Class Form1
         Else
             Me.MenuItem19.Enabled = False
         End If
+        Me.MenuItem6.Enabled = Me.MenuItem19.Enabled
     End Sub
 
     Private Sub tbbStop_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbbStop.Activate

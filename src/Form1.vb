@@ -6,7 +6,6 @@ Imports System.Runtime.InteropServices
 Imports VBCGM.CGM2SVG
 Imports VBCGM.SVG2PPT
 Imports VBCGM.SVGObj
-Imports VBCGM.updateTREE
 Imports ICSharpCode.SharpZipLib.Zip
 Imports System.IO
 Imports System.Net

@@ -1,0 +1,4 @@
+Public Class frmcgm
+    Inherits System.Windows.Forms.Form
+
+End Class
