@@ -48,7 +48,7 @@ Public Class DoTestForm
             fnamecgm = Path.Combine(_path, f & ".cgm")
             ' The reference picture has the drawing's base name in an images subfolder, e.g.
             ' folder C:\t with item a gives C:\t\images\a.png.
-            fnamepng = Path.Combine(_path & "\images", f & ".png")
+            fnamepng = Path.Combine(Path.Combine(_path, "images"), f & ".png")
             Try
                 ' The old picture is cleared first so a failed load doesn't leave the previous
                 ' drawing's picture showing.
