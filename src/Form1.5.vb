@@ -896,15 +896,15 @@ Partial Public Class Form1
         '
         'MenuItem18
         '
-        Me.MenuItem18.Enabled = False
+        Me.MenuItem18.Enabled = True
         Me.MenuItem18.Text = "Dynamic CGM Handler"
-        Me.MenuItem18.Visible = False
+        Me.MenuItem18.Visible = True
         '
         'MenuItem6
         '
         Me.MenuItem6.Enabled = False
         Me.MenuItem6.Text = "Dynamic SVG Editor"
-        Me.MenuItem6.Visible = False
+        Me.MenuItem6.Visible = True
         '
         'MenuItem19
         '
@@ -936,7 +936,7 @@ Partial Public Class Form1
         'MenuItem23
         '
         Me.MenuItem23.Text = "Options..."
-        Me.MenuItem23.Visible = False
+        Me.MenuItem23.Visible = True
         '
         'MenuItem10
         '

@@ -363,9 +363,9 @@ Partial Public Class Form1
             Try
                 If checkK(GetK()) = False Then
                     If MessageBox.Show("Demo has expired. If you wish to continue to use Quick.SVG 2005, would you like to purchase Quick.SVG 2005 at www.vendor.example now?", "Demo - Expired", MessageBoxButtons.YesNo) = DialogResult.Yes Then
-                        Diagnostics.Process.Start(Configuration.ConfigurationSettings.AppSettings("DemoBuy"))
+                        Diagnostics.Process.Start("xdg-open", """" & Configuration.ConfigurationSettings.AppSettings("DemoBuy") & """")
                     Else
-                        Diagnostics.Process.Start(Configuration.ConfigurationSettings.AppSettings("SurveyUrl"))
+                        Diagnostics.Process.Start("xdg-open", """" & Configuration.ConfigurationSettings.AppSettings("SurveyUrl") & """")
                     End If
                     ' Application.Exit does not leave this method, so the lines after this Try
                     ' still run.

@@ -392,7 +392,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
-        Process.Start(VERSIONLINK)
+        Process.Start("xdg-open", """" & VERSIONLINK & """")
     End Sub
 
     Private Sub TabControl1_SelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)

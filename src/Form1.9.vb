@@ -50,7 +50,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub MenuItem27_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem27.Activate
-        System.Diagnostics.Process.Start(System.Configuration.ConfigurationSettings.AppSettings("FormsUrl"))
+        System.Diagnostics.Process.Start("xdg-open", """" & System.Configuration.ConfigurationSettings.AppSettings("FormsUrl") & """")
     End Sub
 
     Private Sub MenuItem17_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem17.Activate
@@ -262,12 +262,12 @@ Partial Public Class Form1
     End Sub
 
     Private Sub MenuItem21_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem21.Activate
-        System.Diagnostics.Process.Start(System.IO.Path.Combine(Application.StartupPath, "QSVG help.pdf"))
+        System.Diagnostics.Process.Start("xdg-open", """" & System.IO.Path.Combine(Application.StartupPath, "QSVG help.pdf") & """")
     End Sub
 
     Private Sub LinkLabel3_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel3.LinkClicked, LinkLabel6.LinkClicked
 
-        System.Diagnostics.Process.Start(System.Configuration.ConfigurationSettings.AppSettings("FormsUrl"))
+        System.Diagnostics.Process.Start("xdg-open", """" & System.Configuration.ConfigurationSettings.AppSettings("FormsUrl") & """")
 
     End Sub
 
@@ -457,7 +457,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub tbbhelp_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbbhelp.Activate
-        System.Diagnostics.Process.Start(System.IO.Path.Combine(Application.StartupPath, "QSVG help.pdf"))
+        System.Diagnostics.Process.Start("xdg-open", """" & System.IO.Path.Combine(Application.StartupPath, "QSVG help.pdf") & """")
     End Sub
 
     Private Sub MenuItem3_BeforePopup(ByVal sender As Object, ByVal e As TD.SandBar.MenuPopupEventArgs) Handles MenuItem3.BeforePopup
@@ -607,7 +607,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub LinkLabel7_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel7.LinkClicked
-        System.Diagnostics.Process.Start(System.Configuration.ConfigurationSettings.AppSettings("HelpUrl"))
+        System.Diagnostics.Process.Start("xdg-open", """" & System.Configuration.ConfigurationSettings.AppSettings("HelpUrl") & """")
     End Sub
 
     Private Sub DCtree_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DCtree.VisibleChanged, DCoptions.VisibleChanged, DockControl3.VisibleChanged
@@ -695,7 +695,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub BtnBuy_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnBuy.Activate
-        System.Diagnostics.Process.Start(System.Configuration.ConfigurationSettings.AppSettings("DemoBuy"))
+        System.Diagnostics.Process.Start("xdg-open", """" & System.Configuration.ConfigurationSettings.AppSettings("DemoBuy") & """")
     End Sub
 
     Private Sub TreeView1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TreeView1.KeyPress
