@@ -60,11 +60,14 @@ Namespace AxSHDocVw
             End Try
         End Sub
 
-        ' rsvg-convert writes a PNG to a temporary file, which is read back and deleted.
+        ' rsvg-convert writes a PNG to a temporary file, which is read back and deleted. The
+        ' drawing is fitted into the control, keeping its aspect, so a large one shows whole.
         Private Sub ShowSvg(ByVal path As String)
             Dim png As String = IO.Path.GetTempFileName()
+            Dim fit As String = ""
+            If Width > 0 AndAlso Height > 0 Then fit = "-a -w " & Width & " -h " & Height & " "
             Try
-                Dim psi As New System.Diagnostics.ProcessStartInfo("rsvg-convert", "-o """ & png & """ """ & path & """")
+                Dim psi As New System.Diagnostics.ProcessStartInfo("rsvg-convert", fit & "-o """ & png & """ """ & path & """")
                 psi.UseShellExecute = False
                 psi.CreateNoWindow = True
                 psi.RedirectStandardError = True
