@@ -58,6 +58,7 @@ Public Class About
     ''' Along with the click handlers, this closes the dialog as soon as it loses focus.
     ''' </summary>
     Private Sub About_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.LostFocus
-        Me.Close()
+        ' Mono takes the focus away while the form is being disposed; closing again then recurses.
+        If Not Disposing AndAlso Not IsDisposed Then Me.Close()
     End Sub
 End Class

@@ -390,8 +390,8 @@ Partial Public Class Form1
 
     Private Sub loadlayout()
         Try
-            If System.IO.File.Exists(System.IO.Path.Combine(Application.StartupPath, "Layout.xml")) Then
-                Dim myReader As New XmlTextReader(System.IO.Path.Combine(Application.StartupPath, "Layout.xml"))
+            If System.IO.File.Exists(System.IO.Path.Combine(Application.StartupPath, "layout.xml")) Then
+                Dim myReader As New XmlTextReader(System.IO.Path.Combine(Application.StartupPath, "layout.xml"))
                 myReader.Read()
                 ' Layout.xml must hold a guilayout element containing bar and then dock, in that
                 ' order. On any mismatch the error is traced and the current layout stays.

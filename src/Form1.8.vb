@@ -365,7 +365,8 @@ Partial Public Class Form1
         AndAlso Me.TreeView1.SelectedNode IsNot Me.TreeView1.Nodes(0).Nodes(0) _
         AndAlso Me.TreeView1.SelectedNode IsNot Me.TreeView1.Nodes(0).Nodes(1) _
         Then
-            Me.TreeView1.Nodes.Remove(Me.TreeView1.SelectedNode)
+            ' Mono's Nodes.Remove only removes a node of that same collection (the root's).
+            Me.TreeView1.SelectedNode.Remove()
         End If
     End Sub
 

@@ -16,4 +16,25 @@ Public Class StartTests
             f.Dispose()
         End Try
     End Sub
+
+    <Fact>
+    Sub J1_ExpiredTrialShowsDemoExpiredAndExits()
+        Dim key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("SOFTWARE\VELVEMEX\App")
+        Dim before As Object = key.GetValue("ValueAdded")
+        Using opener As New UiHelp.FakeOpener()
+            Try
+                ' Expired on 1 January 2000: day, month, year low byte, year high byte.
+                key.SetValue("ValueAdded", New Byte() {1, 1, 2000 And 255, 2000 >> 8})
+                TestHost.Dialogs.Clear()
+                Dim f As VBCGM.Form1 = TestHost.StartForm1()
+                Assert.Contains("Demo - Expired: Yes No", TestHost.Dialogs)
+                ' Not answered Yes: the survey address is opened and the program exits.
+                Assert.Equal(System.Configuration.ConfigurationSettings.AppSettings("SurveyUrl"), opener.NextLine())
+                Assert.True(TestHost.PumpUntil(Function() f.IsDisposed, 5), "the window stayed open")
+            Finally
+                If before Is Nothing Then key.DeleteValue("ValueAdded", False) Else key.SetValue("ValueAdded", before)
+                key.Close()
+            End Try
+        End Using
+    End Sub
 End Class
