@@ -63,7 +63,7 @@ Public Class MenuTests
     Sub J20_HelpAndWebLinksGoToXdgOpen()
         Dim pdf As String = Path.Combine(Application.StartupPath, "QSVG help.pdf")
         Using opener As New FakeOpener()
-            Dim forums As String = System.Configuration.ConfigurationSettings.AppSettings("FormsUrl")
+            Dim forums As String = System.Configuration.ConfigurationManager.AppSettings("FormsUrl")
             Assert.StartsWith("http", forums)
             Dim f As VBCGM.Form1 = TestHost.StartForm1()
             Try
@@ -74,10 +74,10 @@ Public Class MenuTests
                 TestHost.Click(f.MenuItem27)
                 Assert.Equal(forums, opener.NextLine())
                 TestHost.Click(f.BtnBuy)
-                Assert.Equal(System.Configuration.ConfigurationSettings.AppSettings("DemoBuy"), opener.NextLine())
+                Assert.Equal(System.Configuration.ConfigurationManager.AppSettings("DemoBuy"), opener.NextLine())
                 For Each link As LinkLabel In {f.LinkLabel3, f.LinkLabel6, f.LinkLabel7}
                     TestHost.CallPrivate(link, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(link.Links(0)))
-                    Assert.Equal(If(link Is f.LinkLabel7, System.Configuration.ConfigurationSettings.AppSettings("HelpUrl"), forums), opener.NextLine())
+                    Assert.Equal(If(link Is f.LinkLabel7, System.Configuration.ConfigurationManager.AppSettings("HelpUrl"), forums), opener.NextLine())
                 Next
             Finally
                 f.Dispose()

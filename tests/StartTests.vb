@@ -29,7 +29,7 @@ Public Class StartTests
                 Dim f As VBCGM.Form1 = TestHost.StartForm1()
                 Assert.Contains("Demo - Expired: Yes No", TestHost.Dialogs)
                 ' Not answered Yes: the survey address is opened and the program exits.
-                Assert.Equal(System.Configuration.ConfigurationSettings.AppSettings("SurveyUrl"), opener.NextLine())
+                Assert.Equal(System.Configuration.ConfigurationManager.AppSettings("SurveyUrl"), opener.NextLine())
                 Assert.True(TestHost.PumpUntil(Function() f.IsDisposed, 5), "the window stayed open")
             Finally
                 If before Is Nothing Then key.DeleteValue("ValueAdded", False) Else key.SetValue("ValueAdded", before)
