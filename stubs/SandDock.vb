@@ -106,11 +106,6 @@ Namespace TD.SandDock
             If Host IsNot Nothing Then Host.SelectControl(Me)
         End Sub
 
-        ' Takes the tab out of its container (and disposes it when Closable).
-        Public Sub Close()
-            If Host IsNot Nothing Then Host.RemoveControl(Me)
-        End Sub
-
         Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
             MyBase.OnTextChanged(e)
             If Host IsNot Nothing Then Host.Invalidate()
@@ -162,10 +157,7 @@ Namespace TD.SandDock
         End Property
 
         ' Sets the tab order and the selected tab.
-        Public Property LayoutSystem() As LayoutSystemBase
-            Get
-                Return Nothing
-            End Get
+        Public WriteOnly Property LayoutSystem() As LayoutSystemBase
             Set(ByVal value As LayoutSystemBase)
                 Dim list As New List(Of DockControl)
                 Dim selected As DockControl = Nothing
@@ -302,10 +294,14 @@ Namespace TD.SandDock
                 If TabsOnTop Then p.Top = TabHeight Else p.Bottom = TabHeight
             End If
             Select Case Dock
-                Case DockStyle.Left : p.Right = Grip
-                Case DockStyle.Right : p.Left = Grip
-                Case DockStyle.Top : p.Bottom += Grip
-                Case DockStyle.Bottom : p.Top += Grip
+                Case DockStyle.Left
+                    p.Right = Grip
+                Case DockStyle.Right
+                    p.Left = Grip
+                Case DockStyle.Top
+                    p.Bottom += Grip
+                Case DockStyle.Bottom
+                    p.Top += Grip
             End Select
             If _insets <> p Then
                 _insets = p
@@ -315,10 +311,14 @@ Namespace TD.SandDock
 
         Private Function InGrip(ByVal p As Point) As Boolean
             Select Case Dock
-                Case DockStyle.Left : Return p.X >= Width - Grip
-                Case DockStyle.Right : Return p.X < Grip
-                Case DockStyle.Top : Return p.Y >= Height - Grip
-                Case DockStyle.Bottom : Return p.Y < Grip
+                Case DockStyle.Left
+                    Return p.X >= Width - Grip
+                Case DockStyle.Right
+                    Return p.X < Grip
+                Case DockStyle.Top
+                    Return p.Y >= Height - Grip
+                Case DockStyle.Bottom
+                    Return p.Y < Grip
             End Select
             Return False
         End Function
@@ -403,10 +403,14 @@ Namespace TD.SandDock
             Dim dx As Integer = MousePosition.X - _dragFrom.X
             Dim dy As Integer = MousePosition.Y - _dragFrom.Y
             Select Case Dock
-                Case DockStyle.Left : Width = Math.Max(30, _dragSize.Width + dx)
-                Case DockStyle.Right : Width = Math.Max(30, _dragSize.Width - dx)
-                Case DockStyle.Top : Height = Math.Max(30, _dragSize.Height + dy)
-                Case DockStyle.Bottom : Height = Math.Max(30, _dragSize.Height - dy)
+                Case DockStyle.Left
+                    Width = Math.Max(30, _dragSize.Width + dx)
+                Case DockStyle.Right
+                    Width = Math.Max(30, _dragSize.Width - dx)
+                Case DockStyle.Top
+                    Height = Math.Max(30, _dragSize.Height + dy)
+                Case DockStyle.Bottom
+                    Height = Math.Max(30, _dragSize.Height - dy)
             End Select
         End Sub
 

@@ -108,10 +108,16 @@ Namespace CGM2SVG
 
             _names.Clear()
             _svg = New SvgWriter(_opt)
-            _vdcReal = False : _intBits = 16 : _ixBits = 16 : _cBits = 8 : _ciBits = 8
-            _realFixed = True : _realBits = 32
+            _vdcReal = False
+            _intBits = 16
+            _ixBits = 16
+            _cBits = 8
+            _ciBits = 8
+            _realFixed = True
+            _realBits = 32
             For k As Integer = 0 To 2
-                _cMin(k) = 0 : _cMax(k) = 255
+                _cMin(k) = 0
+                _cMax(k) = 255
             Next
             _fonts.Clear()
             _defaults = Nothing
@@ -127,7 +133,8 @@ Namespace CGM2SVG
                 End If
                 ' Header word: class in bits 15-12, id in 11-5, parameter length in 4-0.
                 Dim h As Integer = d(at) * 256 + d(at + 1)
-                cls = h >> 12 : id = (h >> 5) And 127
+                cls = h >> 12
+                id = (h >> 5) And 127
                 Dim n As Integer = h And 31
                 If _names.Count = 0 And (h >> 5) <> 1 Then NotCgm()
                 Dim name As String = ElementName(cls, id)
@@ -182,19 +189,35 @@ Namespace CGM2SVG
         ''' Sets the defaults a picture starts with, then those of METAFILE DEFAULTS REPLACEMENT.
         ''' </summary>
         Private Sub ResetPicture()
-            _vdcIntBits = 16 : _vdcRealFixed = True : _vdcRealBits = 32
-            _direct = False : _lwMode = 1 : _ewMode = 1
-            _x1 = 0 : _y1 = 0
+            _vdcIntBits = 16
+            _vdcRealFixed = True
+            _vdcRealBits = 32
+            _direct = False
+            _lwMode = 1
+            _ewMode = 1
+            _x1 = 0
+            _y1 = 0
             If _vdcReal Then
-                _x2 = 1 : _y2 = 1
+                _x2 = 1
+                _y2 = 1
             Else
-                _x2 = 32767 : _y2 = 32767
+                _x2 = 32767
+                _y2 = 32767
             End If
             _bg = &HFFFFFF
             _table = New Dictionary(Of Integer, Integer)
-            _lineType = 1 : _edgeType = 1 : _interior = 0 : _font = 1 : _edgeVis = False
-            _lineC = 1 : _fillC = 1 : _edgeC = 1 : _textC = 1
-            _lineW = -1 : _edgeW = -1 : _charH = -1
+            _lineType = 1
+            _edgeType = 1
+            _interior = 0
+            _font = 1
+            _edgeVis = False
+            _lineC = 1
+            _fillC = 1
+            _edgeC = 1
+            _textC = 1
+            _lineW = -1
+            _edgeW = -1
+            _charH = -1
             Dim d As Byte() = _defaults, pos As Integer = 0
             Do While Not d Is Nothing AndAlso pos + 2 <= d.Length
                 ' The replacement holds whole elements, none partitioned.
@@ -234,59 +257,105 @@ Namespace CGM2SVG
                     x = E()
                     If x <> 0 And x <> 1 Then Throw New BadData("VDC type " & x)
                     _vdcReal = (x = 1)
-                Case 104 : _intBits = Bits(I())
-                Case 105 : RealPrecision(_realFixed, _realBits)
-                Case 106 : _ixBits = Bits(I())
-                Case 107 : _cBits = Bits(I())
-                Case 108 : _ciBits = Bits(I())
-                Case 109 : CI() ' MAXIMUM COLOUR INDEX: the table takes any index
+                Case 104
+                    _intBits = Bits(I())
+                Case 105
+                    RealPrecision(_realFixed, _realBits)
+                Case 106
+                    _ixBits = Bits(I())
+                Case 107
+                    _cBits = Bits(I())
+                Case 108
+                    _ciBits = Bits(I())
+                Case 109
+                    CI() ' MAXIMUM COLOUR INDEX: the table takes any index
                 Case 110
-                    For k As Integer = 0 To 2 : _cMin(k) = CC() : Next
-                    For k As Integer = 0 To 2 : _cMax(k) = CC() : Next
+                    For k As Integer = 0 To 2
+                        _cMin(k) = CC()
+                    Next
+                    For k As Integer = 0 To 2
+                        _cMax(k) = CC()
+                    Next
                 Case 113
                     _fonts.Clear()
-                    Do While _i < _p.Length : _fonts.Add(Str()) : Loop
+                    Do While _i < _p.Length
+                        _fonts.Add(Str())
+                    Loop
                 Case 112 ' METAFILE DEFAULTS REPLACEMENT, applied at each BEGIN PICTURE
                     _defaults = _p
                 Case 201, 204 ' SCALING MODE (the SVG keeps abstract units), MARKER SIZE SPECIFICATION MODE
-                Case 202 : _direct = (E() = 1)
-                Case 203 : _lwMode = E()
-                Case 205 : _ewMode = E()
+                Case 202
+                    _direct = (E() = 1)
+                Case 203
+                    _lwMode = E()
+                Case 205
+                    _ewMode = E()
                 Case 206
-                    _x1 = VDC() : _y1 = VDC() : _x2 = VDC() : _y2 = VDC()
+                    _x1 = VDC()
+                    _y1 = VDC()
+                    _x2 = VDC()
+                    _y2 = VDC()
                     If _x1 = _x2 Or _y1 = _y2 Then Throw New BadData("empty VDC extent")
-                Case 207 : _bg = Direct()
-                Case 301 : _vdcIntBits = Bits(I())
-                Case 302 : RealPrecision(_vdcRealFixed, _vdcRealBits)
+                Case 207
+                    _bg = Direct()
+                Case 301
+                    _vdcIntBits = Bits(I())
+                Case 302
+                    RealPrecision(_vdcRealFixed, _vdcRealBits)
                 Case 401, 402, 404, 405, 407, 411, 412, 415, 417
                     If Not _svg.InPicture Then Throw New BadData("primitive outside a picture body")
                     Select Case code
-                        Case 401 : LineStyle(_svg.Poly("polyline", Points(2, 1)))
-                        Case 402 : LineStyle(_svg.Disjoint(Points(2, 2)))
-                        Case 407 : FillStyle(_svg.Poly("polygon", Points(3, 1)))
-                        Case 411 : FillStyle(_svg.Rect(VDC(), VDC(), VDC(), VDC()))
-                        Case 412 : FillStyle(_svg.Circle(VDC(), VDC(), VDC()))
-                        Case 415 : LineStyle(_svg.Arc(VDC(), VDC(), VDC(), VDC(), VDC(), VDC(), VDC()))
-                        Case 417 : FillStyle(_svg.Ellipse(VDC(), VDC(), VDC(), VDC(), VDC(), VDC()))
+                        Case 401
+                            LineStyle(_svg.Poly("polyline", Points(2, 1)))
+                        Case 402
+                            LineStyle(_svg.Disjoint(Points(2, 2)))
+                        Case 407
+                            FillStyle(_svg.Poly("polygon", Points(3, 1)))
+                        Case 411
+                            FillStyle(_svg.Rect(VDC(), VDC(), VDC(), VDC()))
+                        Case 412
+                            FillStyle(_svg.Circle(VDC(), VDC(), VDC()))
+                        Case 415
+                            LineStyle(_svg.Arc(VDC(), VDC(), VDC(), VDC(), VDC(), VDC(), VDC()))
+                        Case 417
+                            FillStyle(_svg.Ellipse(VDC(), VDC(), VDC(), VDC(), VDC(), VDC()))
                         Case 404
-                            x = VDC() : y = VDC() : E()
+                            x = VDC()
+                            y = VDC()
+                            E()
                             _svg.TextStyle(_svg.Text(x, y, Str()), Css(Colour(_textC)), _charH, FontName())
                         Case 405
-                            dx = VDC() : dy = VDC() : x = VDC() : y = VDC() : E()
+                            dx = VDC()
+                            dy = VDC()
+                            x = VDC()
+                            y = VDC()
+                            E()
                             _svg.TextStyle(_svg.Text(x, y, Str()), Css(Colour(_textC)), Math.Min(_charH, Math.Abs(dy)), FontName())
                     End Select
-                Case 502 : _lineType = CInt(IX())
-                Case 503 : _lineW = Width(_lwMode)
-                Case 504 : _lineC = CO()
-                Case 510 : _font = CInt(IX())
-                Case 514 : _textC = CO()
-                Case 515 : _charH = VDC()
-                Case 522 : _interior = E()
-                Case 523 : _fillC = CO()
-                Case 527 : _edgeType = CInt(IX())
-                Case 528 : _edgeW = Width(_ewMode)
-                Case 529 : _edgeC = CO()
-                Case 530 : _edgeVis = (E() = 1)
+                Case 502
+                    _lineType = CInt(IX())
+                Case 503
+                    _lineW = Width(_lwMode)
+                Case 504
+                    _lineC = CO()
+                Case 510
+                    _font = CInt(IX())
+                Case 514
+                    _textC = CO()
+                Case 515
+                    _charH = VDC()
+                Case 522
+                    _interior = E()
+                Case 523
+                    _fillC = CO()
+                Case 527
+                    _edgeType = CInt(IX())
+                Case 528
+                    _edgeW = Width(_ewMode)
+                Case 529
+                    _edgeC = CO()
+                Case 530
+                    _edgeVis = (E() = 1)
                 Case 534 ' COLOUR TABLE: start index, then direct colours
                     Dim k As Integer = CInt(CI())
                     Do While _i < _p.Length
@@ -307,10 +376,14 @@ Namespace CGM2SVG
         ' A width in the given specification mode: absolute (VDC), scaled, fractional or mm.
         Private Function Width(ByVal mode As Integer) As Double
             Select Case mode
-                Case 0 : Return Math.Abs(VDC())
-                Case 1 : Return R() * Nominal()
-                Case 2 : Return R() * Math.Abs(_x2 - _x1)
-                Case Else : Return R() * Nominal() * 4 ' the nominal width taken as 0.25 mm
+                Case 0
+                    Return Math.Abs(VDC())
+                Case 1
+                    Return R() * Nominal()
+                Case 2
+                    Return R() * Math.Abs(_x2 - _x1)
+                Case Else
+                    Return R() * Nominal() * 4 ' the nominal width taken as 0.25 mm
             End Select
         End Function
 
@@ -356,7 +429,8 @@ Namespace CGM2SVG
         Private Function Points(ByVal least As Integer, ByVal per As Integer) As List(Of Double)
             Dim pts As New List(Of Double)
             Do While _i < _p.Length
-                pts.Add(VDC()) : pts.Add(VDC())
+                pts.Add(VDC())
+                pts.Add(VDC())
             Loop
             If pts.Count < least * 2 Or (pts.Count \ 2) Mod per <> 0 Then Throw New BadData((pts.Count \ 2) & " points")
             Return pts

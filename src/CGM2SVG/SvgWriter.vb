@@ -167,10 +167,14 @@ Namespace CGM2SVG
             e.SetAttribute("stroke-width", N(width))
             Dim dash() As Integer = Nothing
             Select Case lineType
-                Case 2 : dash = New Integer() {6, 3}
-                Case 3 : dash = New Integer() {1, 3}
-                Case 4 : dash = New Integer() {6, 3, 1, 3}
-                Case 5 : dash = New Integer() {6, 3, 1, 3, 1, 3}
+                Case 2
+                    dash = New Integer() {6, 3}
+                Case 3
+                    dash = New Integer() {1, 3}
+                Case 4
+                    dash = New Integer() {6, 3, 1, 3}
+                Case 5
+                    dash = New Integer() {6, 3, 1, 3, 1, 3}
             End Select
             If dash Is Nothing Or width <= 0 Then Exit Sub
             Dim s As String = ""
