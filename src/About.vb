@@ -15,7 +15,7 @@ Public Class About
     End Sub
 
     Private Sub Label2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label2.Click
-        Process.Start("http://www.vector-viewer.example/")
+        Process.Start("xdg-open", """http://www.vector-viewer.example/""")
 
     End Sub
 

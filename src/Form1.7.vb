@@ -267,6 +267,11 @@ Partial Public Class Form1
         Dim temp As String
 
         Try
+            ' A line from the conversion thread is written on the form's thread, in the order sent.
+            If Me.InvokeRequired Then
+                Me.BeginInvoke(New updateLog(AddressOf LogIt), New Object() {mystring})
+                Exit Sub
+            End If
             ' Callers are serialised on the text box, so trimming, appending and the file write
             ' for one message never interleave with another message.
             SyncLock TextBox1

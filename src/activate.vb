@@ -56,21 +56,26 @@ Partial Public Class activate
         sw = Nothing
         ms.Close()
 
-        Dim a As System.Reflection.Assembly = GetType(activate).Assembly
-        Dim str As IO.Stream = a.GetManifestResourceStream("VBCGM.telvetia.pub.xml")
-        Dim sr As New IO.StreamReader(str)
-        Dim pubkey As String = sr.ReadToEnd
-        sr.Close()
-        str.Close()
+        Try
+            Dim a As System.Reflection.Assembly = GetType(activate).Assembly
+            Dim str As IO.Stream = a.GetManifestResourceStream("VBCGM.telvetia.pub.xml")
+            Dim sr As New IO.StreamReader(str)
+            Dim pubkey As String = sr.ReadToEnd
+            sr.Close()
+            str.Close()
 
-        Dim rsa As New System.Security.Cryptography.RSACryptoServiceProvider
+            Dim rsa As New System.Security.Cryptography.RSACryptoServiceProvider
 
-        rsa.FromXmlString(pubkey)
+            rsa.FromXmlString(pubkey)
 
-        ' The signature is checked against the public key embedded in the assembly. A Sign
-        ' that does not verify is dropped, so the form treats the copy as not activated.
-        If Not rsa.VerifyData(ms.ToArray, "SHA1", Convert.FromBase64String(_sign)) Then _
+            ' The signature is checked against the public key embedded in the assembly. A Sign
+            ' that does not verify, or no key to check it with, is dropped, so the form treats
+            ' the copy as not activated.
+            If Not rsa.VerifyData(ms.ToArray, "SHA1", Convert.FromBase64String(_sign)) Then _
+                _sign = ""
+        Catch
             _sign = ""
+        End Try
 
     End Sub
 
@@ -148,16 +153,16 @@ Partial Public Class activate
         sw = Nothing
         ms.Close()
 
-        Dim a As System.Reflection.Assembly = GetType(activate).Assembly
-        Dim str As IO.Stream = a.GetManifestResourceStream("VBCGM.telvetia.pub.xml")
-        Dim sr As New IO.StreamReader(str)
-        Dim pubkey As String = sr.ReadToEnd
-        sr.Close()
-        str.Close()
-
-        Dim rsa As New System.Security.Cryptography.RSACryptoServiceProvider
-        rsa.FromXmlString(pubkey)
         Try
+            Dim a As System.Reflection.Assembly = GetType(activate).Assembly
+            Dim str As IO.Stream = a.GetManifestResourceStream("VBCGM.telvetia.pub.xml")
+            Dim sr As New IO.StreamReader(str)
+            Dim pubkey As String = sr.ReadToEnd
+            sr.Close()
+            str.Close()
+
+            Dim rsa As New System.Security.Cryptography.RSACryptoServiceProvider
+            rsa.FromXmlString(pubkey)
             If Not rsa.VerifyData(ms.ToArray, "SHA1", _
                 Convert.FromBase64String(_sign)) Then
                 _sign = ""
@@ -249,9 +254,15 @@ Partial Public Class activate
         txtData.Visible = True
     End Sub
 
+    Private _exiting As Boolean = False
+
     Protected Overrides Sub OnClosing(ByVal e As System.ComponentModel.CancelEventArgs)
-        ' Closing the form without a verified Sign ends the whole application.
-        If _sign = "" Then Application.Exit()
+        ' Closing the form without a verified Sign ends the whole application. Mono's
+        ' Application.Exit closes this form again, so the exit is started only once.
+        If _sign = "" AndAlso Not _exiting Then
+            _exiting = True
+            Application.Exit()
+        End If
     End Sub
 
 End Class

@@ -1,6 +1,6 @@
 ' Stands in for Internet Explorer's ActiveX WebBrowser control (AxSHDocVw.AxWebBrowser), which
 ' can't be had without COM. An SVG or SVGZ file is drawn by rsvg-convert (Debian's librsvg2-bin)
-' and shown as a picture; XML, HTML and text files are shown as text; "about:..." shows its text;
+' and shown as a picture; XML and HTML files are shown as text; "about:..." shows its text;
 ' anything else shows its address.
 Namespace AxSHDocVw
 
@@ -38,19 +38,23 @@ Namespace AxSHDocVw
             Navigate2(url)
         End Sub
 
+        ' Called from any thread, as the ActiveX control was: the work runs on the control's own.
         Public Sub Navigate2(ByVal url As String)
+            If InvokeRequired Then
+                BeginInvoke(New Action(Of String)(AddressOf Navigate2), url)
+                Return
+            End If
             If url.StartsWith("about:", StringComparison.OrdinalIgnoreCase) Then
                 ShowText(url.Substring(6))
                 Return
             End If
             Try
                 Dim path As String = url
-                If path.StartsWith("file:", StringComparison.OrdinalIgnoreCase) Then path = New Uri(path).LocalPath
                 If IO.Path.DirectorySeparatorChar = "/"c Then path = path.Replace("\"c, "/"c)
                 Select Case IO.Path.GetExtension(path).ToLowerInvariant()
                     Case ".svg", ".svgz"
                         ShowSvg(path)
-                    Case ".xml", ".html", ".htm", ".txt", ".log", ".xsl", ".xslt"
+                    Case ".xml", ".html", ".htm"
                         ShowText(IO.File.ReadAllText(path))
                     Case Else
                         ShowText(url)
