@@ -22,8 +22,8 @@ Module BatchWorkspace
             sr.Close()
             For Each node As Object In xmlDoc.SelectNodes("//cgm")
                 Dim fi As New IO.FileInfo(node.innertext())
-                ' Case-sensitive check, so a path ending in ".CGM" is skipped silently.
-                If fi.FullName.EndsWith("cgm") = True Then
+                ' .cgm and .cgm4 in any case, as Add CGM takes them.
+                If fi.Extension.ToLower = ".cgm" OrElse fi.Extension.ToLower = ".cgm4" Then
                     If IO.File.Exists(fi.ToString) Then
                         Dim td As New Form1.ListDisplay
                         With td

@@ -34,8 +34,9 @@ Partial Public Class Form1
     End Sub
 
     Private Sub LoadFilters()
-        ' Cleared every time, so with CheckBox3 unchecked no filters are applied.
+        ' Cleared every time, so with CheckBox3 unchecked no filters or context menu are applied.
         myFilters.Clear()
+        myContextMenu = String.Empty
 
         If CheckBox3.Checked = True Then
             Dim myConfig As New config(System.IO.Path.Combine(Application.StartupPath, "config.xml"))

@@ -409,6 +409,7 @@ Partial Public Class Form1
         If Me.SFDB.ShowDialog = DialogResult.OK Then
             BatchWorkspace.SaveBatch(Me.TreeView1, Me.SFDB.FileName())
             Me.RecentBatchAtTop(Me.SFDB.FileName())
+            BatchWorkspace.CurrentBatch = Me.SFDB.FileName()
             Me.Text = "Quick.SVG 2005 - " + Path.GetFileNameWithoutExtension(SFDB.FileName())
             StatusBar1.Panels(1).Text = "Workspace Saved"
         End If

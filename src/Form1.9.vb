@@ -54,8 +54,8 @@ Partial Public Class Form1
     End Sub
 
     Private Sub MenuItem17_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem17.Activate
-        ' A relative path, so layout.xml is written to the process's current directory, in ASCII.
-        Dim writer As New XmlTextWriter("layout.xml", System.Text.Encoding.ASCII)
+        ' layout.xml is written beside the executable, where loadlayout reads it, in ASCII.
+        Dim writer As New XmlTextWriter(System.IO.Path.Combine(Application.StartupPath, "layout.xml"), System.Text.Encoding.ASCII)
         Dim mylay As String
 
         writer.WriteStartDocument()
@@ -372,11 +372,11 @@ Partial Public Class Form1
         myform.debug = Me.debugmode
         myform.ShowDialog()
         ' Only an accepted dialog changes debug mode, and the new value is saved to config.xml
-        ' next to the executable.
+        ' next to the executable as the single digit the start reads.
         If myform.status = 1 Then
             Me.debugmode = myform.ChkboxDebug.Checked
             Dim appconfig As New config(System.IO.Path.Combine(Application.StartupPath, "config.xml"))
-            appconfig.SetValue("debugmode", Me.debugmode.ToString)
+            appconfig.SetValue("debugmode", IIf(Me.debugmode, "1", "0"))
             appconfig.Complete()
         End If
         myform.Dispose()

@@ -169,6 +169,7 @@ Public Class cmenu
             doc.Load(path)
             BuildTree(doc)
             myFileName = path
+            fileModified = False
             Return True
         Catch ex As Exception
             ' On failure the tree is replaced by a blank menu.

@@ -55,6 +55,8 @@ Partial Public Class edithyperlinks
         If ListBox1.SelectedIndex > -1 Then
             Dim sw As System.IO.StreamWriter
             Dim newvalue As String = InputBox("New URL", "Change URL", ListBox1.SelectedItem.mystring)
+            ' Cancel returns "", so the file is left alone.
+            If newvalue = "" Then Exit Sub
             ' Open file
             System.IO.File.Delete(mypath)
             ' Text before the value and from its closing quote on is kept, so only the quoted
