@@ -96,10 +96,12 @@ Public Class DCH
         If listFilters.SelectedIndex >= 0 AndAlso listFilters.SelectedIndex <> listFilters.Items.Count - 1 Then
             Dim tmp As Object = listFilters.SelectedItem
             Dim i As Integer = listFilters.SelectedIndex
+            Dim ticked As Boolean = listFilters.GetItemChecked(i)
             ' Moving down: with [a,b,c] and b selected, inserting at 3 gives [a,b,c,b], then
-            ' removing 1 gives [a,c,b].
+            ' removing 1 gives [a,c,b]. The inserted copy gets the tick of the one removed.
             listFilters.Items.Insert(i + 2, tmp)
             listFilters.Items.RemoveAt(i)
+            listFilters.SetItemChecked(i + 1, ticked)
         End If
     End Sub
 
@@ -107,9 +109,12 @@ Public Class DCH
         If listFilters.SelectedIndex > 0 Then
             Dim tmp As Object = listFilters.SelectedItem
             Dim i As Integer = listFilters.SelectedIndex
-            ' Inserting above shifts the original to i + 1, which is then removed.
+            Dim ticked As Boolean = listFilters.GetItemChecked(i)
+            ' Inserting above shifts the original to i + 1, which is then removed. The inserted
+            ' copy gets the tick of the one removed.
             listFilters.Items.Insert(i - 1, tmp)
             listFilters.Items.RemoveAt(i + 1)
+            listFilters.SetItemChecked(i - 1, ticked)
         End If
     End Sub
 
