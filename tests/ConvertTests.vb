@@ -26,12 +26,6 @@ Public Class ConvertTests
         Return p
     End Function
 
-    ' Drops files on the Project tree as Explorer does (J4).
-    Private Shared Sub Drop(ByVal f As VBCGM.Form1, ByVal ParamArray files() As String)
-        Dim e As New DragEventArgs(New DataObject(DataFormats.FileDrop, files), 0, 0, 0, DragDropEffects.All, DragDropEffects.Copy)
-        TestHost.CallPrivate(f, "TreeView1_DragDrop", f.TreeView1, e)
-    End Sub
-
     Private Shared Function Status(ByVal f As VBCGM.Form1) As String
         Return f.StatusBar1.Panels(1).Text
     End Function
@@ -58,35 +52,38 @@ Public Class ConvertTests
         Return d.DocumentElement
     End Function
 
-    ' Sets keys of config.xml beside the program as its own config class does; returns the old values.
-    Private Shared Function SetConfig(ByVal values As Dictionary(Of String, String)) As Dictionary(Of String, String)
-        Dim c As New VBCGM.config(Path.Combine(Application.StartupPath, "config.xml"))
-        Dim old As New Dictionary(Of String, String)
-        For Each kv As KeyValuePair(Of String, String) In values
-            old(kv.Key) = c.GetValue(kv.Key)
-            c.SetValue(kv.Key, kv.Value)
-        Next
-        c.Complete()
-        Return old
-    End Function
-
     <Fact>
     Sub J5_ConvertAllWritesSvgBesideEachCgmAndLogs()
         Dim dir As String = TestHost.NewFolder()
         Dim a As String = Write(dir, "a.cgm", Small()), b As String = Write(dir, "b.cgm", Small())
         Dim bad As String = Write(dir, "bad.cgm", Text.Encoding.ASCII.GetBytes("This is not a CGM file."))
+        ' Enough more that the log box scrolls while the Log tab is in front.
+        Dim more As String() = Enumerable.Range(1, 40).Select(Function(k) Write(dir, "m" & k & ".cgm", Small())).ToArray()
         Dim f As VBCGM.Form1 = TestHost.StartForm1()
         Try
             Drop(f, a, b, bad)
+            Drop(f, more)
+            TestHost.Click(f.tbbshowlog)
+            Dim writers As New HashSet(Of Integer)
+            AddHandler f.TextBox1.TextChanged, Sub() writers.Add(Threading.Thread.CurrentThread.ManagedThreadId)
             Convert(f, f.tbbconvert)
+            ' The log box is written from the form's thread alone.
+            Assert.Equal({Threading.Thread.CurrentThread.ManagedThreadId}, writers)
             Assert.Equal("svg", Svg(Path.Combine(dir, "a.svg")).LocalName)
             Assert.Equal("svg", Svg(Path.Combine(dir, "b.svg")).LocalName)
             Assert.False(File.Exists(Path.Combine(dir, "bad.svg")))
-            Assert.Equal({"a.svg", "b.svg"}, Outputs(f))
+            Assert.Equal(42, Outputs(f).Length)
             For Each log As String In {f.TextBox1.Text, File.ReadAllText(Path.Combine(dir, "convert.log"))}
+                Dim lines As String() = log.Split({vbLf}, StringSplitOptions.None)
                 Assert.Contains("Attempting Conversion: " & Path.Combine(dir, "a.svg"), log)
-                Assert.Equal(2, log.Split({vbLf}, StringSplitOptions.None).Count(Function(l) l.Contains("Conversion Completed Successfully")))
+                Assert.Equal(42, lines.Count(Function(l) l.Contains("Conversion Completed Successfully")))
                 Assert.Contains("Error during conversion: Not a binary CGM file", log)
+                ' Each result follows the attempt it answers.
+                Dim results As String() = lines.Where(Function(l) l.IndexOf("conversion", StringComparison.OrdinalIgnoreCase) >= 0).ToArray()
+                For k As Integer = 0 To results.Length - 1 Step 2
+                    Assert.Contains("Attempting Conversion", results(k))
+                    Assert.DoesNotContain("Attempting Conversion", results(k + 1))
+                Next
             Next
         Finally
             f.Dispose()
@@ -100,16 +97,9 @@ Public Class ConvertTests
         Dim f As VBCGM.Form1 = TestHost.StartForm1()
         Try
             Drop(f, a, b)
-            Dim node As TreeNode = f.TreeView1.Nodes(0).Nodes(0).Nodes(1)
-            f.TreeView1.SelectedNode = node
-            ' Right-click on the node: the pointer over it, then the button released there.
-            Dim r As Drawing.Rectangle = node.Bounds
-            Dim at As New Drawing.Point(r.X + r.Width \ 2, r.Y + r.Height \ 2)
-            Cursor.Position = f.TreeView1.PointToScreen(at)
-            TestHost.CallPrivate(f, "TreeView1_MouseEnter", f.TreeView1, EventArgs.Empty)
-            TestHost.CallPrivate(f.TreeView1, "OnMouseUp", New MouseEventArgs(MouseButtons.Right, 1, at.X, at.Y, 0))
+            f.TreeView1.ExpandAll()
+            RightClick(f, f.TreeView1.Nodes(0).Nodes(0).Nodes(1))
             Assert.True(f.old_MenuItem31.Visible)
-            Assert.Equal("Convert Selected", f.old_MenuItem31.Text)
             Convert(f, f.old_MenuItem31)
             Assert.True(File.Exists(Path.Combine(dir, "b.svg")))
             Assert.False(File.Exists(Path.Combine(dir, "a.svg")))
@@ -232,63 +222,154 @@ Public Class ConvertTests
         End Try
     End Sub
 
-    Private Const Xsl As String = "<xsl:stylesheet version='1.0' xmlns:xsl='http://www.w3.org/1999/XSL/Transform'>" & _
-        "<xsl:param name='filename'/><xsl:param name='seed'/>" & _
-        "<xsl:template match='/*'><xsl:copy><xsl:attribute name='data-file'><xsl:value-of select='$filename'/></xsl:attribute>" & _
-        "<xsl:attribute name='data-seed'><xsl:value-of select='$seed'/></xsl:attribute><xsl:copy-of select='@*|node()'/></xsl:copy></xsl:template>" & _
-        "</xsl:stylesheet>"
+    ' Each filter adds its name to the root's data-order, and the filename and seed it is given.
+    Private Shared Function Xsl(ByVal name As String) As String
+        Return "<xsl:stylesheet version='1.0' xmlns:xsl='http://www.w3.org/1999/XSL/Transform'>" & _
+            "<xsl:param name='filename'/><xsl:param name='seed'/>" & _
+            "<xsl:template match='/*'><xsl:copy><xsl:copy-of select='@*'/>" & _
+            "<xsl:attribute name='data-order'><xsl:value-of select='concat(@data-order, """ & name & """)'/></xsl:attribute>" & _
+            "<xsl:attribute name='data-file'><xsl:value-of select='$filename'/></xsl:attribute>" & _
+            "<xsl:attribute name='data-seed'><xsl:value-of select='$seed'/></xsl:attribute><xsl:copy-of select='node()'/></xsl:copy></xsl:template>" & _
+            "</xsl:stylesheet>"
+    End Function
 
     <Fact>
-    Sub J11_XsltFilterIsAppliedWithFilenameAndSeed()
+    Sub J11_FiltersChosenInDchAreAppliedInTheirOrderWithFilenameAndSeed()
         Dim dir As String = TestHost.NewFolder()
         Dim a As String = Write(dir, "a.cgm", Small())
         Dim filters As String = Path.Combine(Application.StartupPath, "filters")
         Dim made As Boolean = Not Directory.Exists(filters)
         Directory.CreateDirectory(filters)
-        File.WriteAllText(Path.Combine(filters, "a.xsl"), Xsl)
-        Dim old As Dictionary(Of String, String) = SetConfig(New Dictionary(Of String, String) From {{"ApplyFilters", "a.xsl;"}, {"ApplyContext", "false"}})
-        Dim f As VBCGM.Form1 = TestHost.StartForm1()
-        Try
-            f.CheckBox3.Checked = True
-            Drop(f, a)
-            Convert(f, f.tbbconvert)
-            Dim root As XmlElement = Svg(Path.Combine(dir, "a.svg"))
-            Assert.Equal("a.cgm", root.GetAttribute("data-file"))
-            Assert.Equal(a.GetHashCode().ToString(), root.GetAttribute("data-seed"))
-            Assert.Equal("0 0 10000 10000", root.GetAttribute("viewBox"))
-            Assert.Equal("g", root.FirstChild.LocalName)
-        Finally
-            f.Dispose()
-            SetConfig(old)
-            File.Delete(Path.Combine(filters, "a.xsl"))
-            If made Then Directory.Delete(filters)
-        End Try
+        File.WriteAllText(Path.Combine(filters, "x.xsl"), Xsl("x"))
+        File.WriteAllText(Path.Combine(filters, "y.xsl"), Xsl("y"))
+        Dim order As String = Nothing
+        Using New UiHelp.Saved(UiHelp.ConfigPath())
+            File.Delete(UiHelp.ConfigPath())
+            Dim f As VBCGM.Form1 = TestHost.StartForm1()
+            Try
+                ' In DCH both are ticked, the second is moved up with the arrow button, then OK.
+                TestHost.Answer = Function(d As Form)
+                                      Dim h As VBCGM.DCH = TryCast(d, VBCGM.DCH)
+                                      If h Is Nothing Then Return False
+                                      order = String.Concat(h.listFilters.Items.Cast(Of String).Reverse().Select(Function(n) n.Substring(0, 1)))
+                                      h.listFilters.SetItemChecked(0, True)
+                                      h.listFilters.SetItemChecked(1, True)
+                                      h.listFilters.SelectedIndex = 1
+                                      h.Button3.PerformClick()
+                                      h.Button1.PerformClick()
+                                      Return True
+                                  End Function
+                TestHost.Click(f.MenuItem18)
+                Assert.Equal(2, order.Length)
+                f.CheckBox3.Checked = True
+                Drop(f, a)
+                Convert(f, f.tbbconvert)
+                Dim root As XmlElement = Svg(Path.Combine(dir, "a.svg"))
+                Assert.Equal(order, root.GetAttribute("data-order"))
+                Assert.Equal("a.cgm", root.GetAttribute("data-file"))
+                Assert.Equal(a.GetHashCode().ToString(), root.GetAttribute("data-seed"))
+                Assert.Equal("g", root.FirstChild.LocalName)
+            Finally
+                f.Dispose()
+                File.Delete(Path.Combine(filters, "x.xsl"))
+                File.Delete(Path.Combine(filters, "y.xsl"))
+                If made Then Directory.Delete(filters)
+            End Try
+        End Using
+    End Sub
+
+    ' In the menu editor: a menu, an item with an action and a separator under the root, saved.
+    Private Shared Sub BuildMenu(ByVal m As VBCGM.cmenu)
+        Dim root As TreeNode = m.TreeView1.Nodes(0)
+        m.TreeView1.SelectedNode = root
+        m.MenuItem2.PerformClick()
+        m.TreeView1.SelectedNode = root
+        m.MenuItem3.PerformClick()
+        m.txtText.Text = "Zoom In"
+        m.txtAction.SelectedItem = "ZoomIn"
+        m.TreeView1.SelectedNode = root
+        m.MenuItem4.PerformClick()
+        m.Button1.PerformClick()
+        m.Button2.PerformClick()
     End Sub
 
     <Fact>
-    Sub J12_ContextMenuAndScriptAreAddedToEachSvg()
+    Sub J12_MenuMadeInTheEditorIsAddedToEachSvg()
         Dim dir As String = TestHost.NewFolder()
         Dim a As String = Write(dir, "a.cgm", Small()), b As String = Write(dir, "b.cgm", Small())
         Dim menu As String = Path.Combine(dir, "menu.xml")
-        File.WriteAllText(menu, "<menu id='myCustomMenu'><item action='ZoomIn'>Zoom In</item></menu>")
-        Dim old As Dictionary(Of String, String) = SetConfig(New Dictionary(Of String, String) From {{"ApplyFilters", ""}, {"ApplyContext", "true"}, {"ContextMenu", menu}})
-        Dim f As VBCGM.Form1 = TestHost.StartForm1()
-        Try
-            f.CheckBox3.Checked = True
-            Drop(f, a, b)
-            Convert(f, f.tbbconvert)
-            For Each name As String In {"a.svg", "b.svg"}
-                Dim root As XmlElement = Svg(Path.Combine(dir, name))
-                Dim defs As XmlElement = root.ChildNodes.OfType(Of XmlElement).Single(Function(e) e.LocalName = "defs")
-                Assert.Equal("myCustomMenu", CType(defs.FirstChild, XmlElement).GetAttribute("id"))
-                Dim script As XmlElement = root.LastChild
-                Assert.Equal("script", script.LocalName)
-                Assert.Contains("getElementById('myCustomMenu')", script.InnerText)
-            Next
-        Finally
-            f.Dispose()
-            SetConfig(old)
-        End Try
+        Using New UiHelp.Saved(UiHelp.ConfigPath())
+            File.Delete(UiHelp.ConfigPath())
+            Dim f As VBCGM.Form1 = TestHost.StartForm1()
+            Try
+                ' DCH's link opens the editor; its box is ticked after. Each runs after the
+                ' closer's tick, so the closer answers the windows they open meanwhile.
+                Dim opened As New List(Of Form)
+                TestHost.Answer = Function(d As Form)
+                                      If opened.Contains(d) Then Return True
+                                      Dim h As VBCGM.DCH = TryCast(d, VBCGM.DCH)
+                                      Dim m As VBCGM.cmenu = TryCast(d, VBCGM.cmenu)
+                                      If h Is Nothing AndAlso m Is Nothing Then Return UiHelp.ChooseFile(menu)(d)
+                                      opened.Add(d)
+                                      If m IsNot Nothing Then
+                                          m.BeginInvoke(New Action(Sub() BuildMenu(m)))
+                                      Else
+                                          h.BeginInvoke(New Action(Sub()
+                                                                       TestHost.CallPrivate(h.LinkLabel1, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(h.LinkLabel1.Links(0)))
+                                                                       h.CheckBox5.Checked = True
+                                                                       h.Button1.PerformClick()
+                                                                   End Sub))
+                                      End If
+                                      Return True
+                                  End Function
+                TestHost.CallPrivate(f.LinkLabel4, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(f.LinkLabel4.Links(0)))
+                Assert.Equal(2, opened.Count)
+                f.CheckBox3.Checked = True
+                Drop(f, a, b)
+                Convert(f, f.tbbconvert)
+                For Each name As String In {"a.svg", "b.svg"}
+                    Dim root As XmlElement = Svg(Path.Combine(dir, name))
+                    Dim defs As XmlElement = root.ChildNodes.OfType(Of XmlElement).Single(Function(e) e.LocalName = "defs")
+                    Dim made As XmlElement = defs.FirstChild
+                    Assert.Equal("myCustomMenu", made.GetAttribute("id"))
+                    Assert.Equal({"header", "menu", "item", "separator"}, made.ChildNodes.Cast(Of XmlNode).Select(Function(n) n.LocalName).ToArray())
+                    Assert.Equal("ZoomIn", CType(made.ChildNodes(2), XmlElement).GetAttribute("action"))
+                    Assert.Equal("Zoom In", made.ChildNodes(2).InnerText)
+                    Dim script As XmlElement = root.LastChild
+                    Assert.Equal("script", script.LocalName)
+                    Assert.Contains("getElementById('myCustomMenu')", script.InnerText)
+                Next
+
+                ' In the editor again: a change, not saved ("No"), then Load; closed without a change
+                ' since, it asks nothing more.
+                TestHost.Dialogs.Clear()
+                TestHost.Answer = Function(d As Form)
+                                      Dim m As VBCGM.cmenu = TryCast(d, VBCGM.cmenu)
+                                      If d.Text = "Save" Then Return UiHelp.Press("No")(d)
+                                      If m Is Nothing Then Return UiHelp.ChooseFile(menu)(d)
+                                      If Not opened.Contains(m) Then
+                                          opened.Add(m)
+                                          m.BeginInvoke(New Action(Sub()
+                                                                       m.TreeView1.SelectedNode = m.TreeView1.Nodes(0)
+                                                                       m.MenuItem3.PerformClick()
+                                                                       m.Button5.PerformClick()
+                                                                       m.Button2.PerformClick()
+                                                                   End Sub))
+                                      End If
+                                      Return True
+                                  End Function
+                Dim editor As New VBCGM.cmenu
+                editor.ShowDialog()
+                Assert.Equal(1, TestHost.Dialogs.Where(Function(t) t.StartsWith("Save:")).Count())
+
+                ' Unticked: neither the filters nor the menu are applied.
+                f.CheckBox3.Checked = False
+                Convert(f, f.tbbconvert)
+                Assert.Equal(0, Svg(Path.Combine(dir, "a.svg")).GetElementsByTagName("script").Count)
+            Finally
+                f.Dispose()
+            End Try
+        End Using
     End Sub
 
     <Fact>

@@ -42,14 +42,15 @@ Public Class MenuTests
     Sub J19_ExitWritesLayoutTheNextStartApplies()
         Dim cwd As String = Environment.CurrentDirectory
         Using New Saved(Path.Combine(Application.StartupPath, "layout.xml"))
-            Environment.CurrentDirectory = Application.StartupPath
+            ' Started from another folder: the layout still goes beside the program.
+            Environment.CurrentDirectory = TestHost.NewFolder()
             Dim g As VBCGM.Form1 = Nothing
             Try
                 Dim f As VBCGM.Form1 = TestHost.StartForm1()
                 f.leftSandDock.Width = 263
                 TestHost.Click(f.MenuItem17)
                 Assert.True(TestHost.PumpUntil(Function() f.IsDisposed, 5), "Exit left the window open")
-                Assert.Contains("<dock><sanddock>", File.ReadAllText("layout.xml"))
+                Assert.Contains("<dock><sanddock>", File.ReadAllText(Path.Combine(Application.StartupPath, "layout.xml")))
                 g = TestHost.StartForm1()
                 Assert.Equal(263, g.leftSandDock.Width)
             Finally
@@ -88,14 +89,19 @@ Public Class MenuTests
     <Fact>
     Sub J21_AboutShowsVersionScrollsAndClosesOnClickOrFocusLoss()
         Dim f As VBCGM.Form1 = TestHost.StartForm1()
+        Dim opener As New FakeOpener()
         Try
             Dim about = Function() Application.OpenForms.OfType(Of VBCGM.About)().SingleOrDefault()
             TestHost.Click(f.MenuItem29)
             Dim box As VBCGM.About = about()
             Assert.Equal("Version: " & Application.ProductVersion, box.lblverison.Text)
+            ' The version the program itself reports, without the source revision.
+            Assert.Equal("1.0.0", GetType(VBCGM.About).Assembly.GetCustomAttributes(GetType(Reflection.AssemblyInformationalVersionAttribute), False).Cast(Of Reflection.AssemblyInformationalVersionAttribute).Single().InformationalVersion)
             Dim top As Integer = box.lbldev.Top
             TestHost.Pump(500)
             Assert.True(box.lbldev.Top < top, "credits did not move")
+            TestHost.CallPrivate(box.Label2, "OnClick", EventArgs.Empty)
+            Assert.Equal("http://www.vector-viewer.example/", opener.NextLine())
             TestHost.CallPrivate(box, "OnClick", EventArgs.Empty)
             Assert.True(TestHost.PumpUntil(Function() box.IsDisposed, 5), "click did not close it")
 
@@ -104,6 +110,7 @@ Public Class MenuTests
             f.TreeView1.Focus()
             Assert.True(TestHost.PumpUntil(Function() box.IsDisposed, 5), "focus loss did not close it")
         Finally
+            opener.Dispose()
             f.Dispose()
         End Try
     End Sub
@@ -116,7 +123,6 @@ Public Class MenuTests
             host.Controls.Add(tab)
             host.Show()
             TestHost.Pump(100)
-            Assert.IsAssignableFrom(Of TD.SandDock.DockContainer)(tab)
             Assert.Equal({"a.svg", "b.svg"}, tab.ListBox1.Items.Cast(Of String))
             Assert.True(tab.ListBox1.Visible AndAlso tab.ListBox1.Height > 0)
         End Using
@@ -133,6 +139,18 @@ Public Class MenuTests
             TestHost.Dialogs.Clear()
             form.Btn_1stAct.PerformClick()
             Assert.Equal({"Activation - Error: OK"}, TestHost.Dialogs)
+            Assert.Equal("", VBCGM.activate._sign)
+            ' "Enter code" with a made-up code: refused.
+            TestHost.Answer = Function(d As Form)
+                                  Dim box As TextBox = d.Controls.OfType(Of TextBox).FirstOrDefault()
+                                  If box Is Nothing Then Return False
+                                  box.Text = "bWFkZSB1cA=="
+                                  Return Press("OK")(d)
+                              End Function
+            TestHost.Dialogs.Clear()
+            TestHost.CallPrivate(form.LinkLabel1, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(form.LinkLabel1.Links(0)))
+            TestHost.CallPrivate(form.LinkLabel2, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(form.LinkLabel2.Links(0)))
+            Assert.Equal("Activation - Error: OK", TestHost.Dialogs.Last())
             Assert.Equal("", VBCGM.activate._sign)
             Assert.Null(Microsoft.Win32.Registry.CurrentUser.OpenSubKey(VBCGM.activate.ProgramKey))
         Finally

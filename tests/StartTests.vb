@@ -2,18 +2,23 @@ Public Class StartTests
 
     <Fact>
     Sub J1_StartShowsMainWindowAndStoresTrialExpiry()
+        Dim key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("SOFTWARE\VELVEMEX\App")
+        Dim before As Object = key.GetValue("ValueAdded")
+        key.DeleteValue("ValueAdded", False)
         Dim f As VBCGM.Form1 = TestHost.StartForm1()
         Try
             Assert.StartsWith("Quick.SVG 2005", f.Text)
             Assert.EndsWith(" Demo", f.Text)
             Assert.True(f.DocumentContainer1.Documents.Contains(f.DockControl1))
             Assert.True(f.DocumentContainer1.Documents.Contains(f.DockControl2))
-            Dim key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("SOFTWARE\VELVEMEX\App")
-            Assert.NotNull(key)
-            Dim v As Byte() = key.GetValue("ValueAdded")
-            Assert.Equal(4, v.Length)
+            ' The first start stores today plus 30 days: day, month, year low byte, year high byte.
+            Dim expiry As Date = Date.Today.AddDays(30)
+            Dim stored As Byte() = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("SOFTWARE\VELVEMEX\App").GetValue("ValueAdded")
+            Assert.Equal(New Byte() {expiry.Day, expiry.Month, expiry.Year And 255, expiry.Year >> 8}, stored)
         Finally
             f.Dispose()
+            If before Is Nothing Then key.DeleteValue("ValueAdded", False) Else key.SetValue("ValueAdded", before)
+            key.Close()
         End Try
     End Sub
 

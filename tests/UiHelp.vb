@@ -49,14 +49,18 @@ Module UiHelp
         TestHost.CallPrivate(f.TreeView1, "OnDragDrop", e)
     End Sub
 
-    ''' <summary>Moves the pointer onto node and right-clicks it.</summary>
-    Sub RightClick(ByVal f As VBCGM.Form1, ByVal node As TreeNode)
+    ''' <summary>Moves the pointer onto node and right-clicks it; with item, clicks that entry of the menu and closes it.</summary>
+    Sub RightClick(ByVal f As VBCGM.Form1, ByVal node As TreeNode, Optional ByVal item As TD.SandBar.MenuButtonItem = Nothing)
         Dim r As System.Drawing.Rectangle = node.Bounds
         Dim p As New System.Drawing.Point(r.X + r.Width \ 2, r.Y + r.Height \ 2)
         Cursor.Position = f.TreeView1.PointToScreen(p)
         TestHost.Pump(200)
         TestHost.CallPrivate(f.TreeView1, "OnMouseUp", New MouseEventArgs(MouseButtons.Right, 1, p.X, p.Y, 0))
         TestHost.Pump(100)
+        If item Is Nothing Then Return
+        Assert.True(item.Visible)
+        TestHost.Click(item)
+        CType(TestHost.GetPrivate(f.ContextMenu1, "_menu"), ContextMenuStrip).Close()
     End Sub
 
     ''' <summary>Keeps a file's content, or its absence, and puts it back (and clears TestHost.Answer) when disposed.</summary>

@@ -6,10 +6,8 @@ Imports System.Drawing
 ''' </summary>
 Public Class ViewTests
 
-    ' A binary CGM: BEGIN METAFILE "t", METAFILE VERSION 1, BEGIN PICTURE "p", BEGIN PICTURE BODY,
-    ' POLYLINE (100,100)-(900,900), END PICTURE, END METAFILE.
-    Private Shared ReadOnly CgmBytes As Byte() = {&H0, &H22, &H1, &H74, &H10, &H22, &H0, &H1, &H0, &H62, &H1, &H70, &H0, &H80,
-        &H40, &H28, &H0, &H64, &H0, &H64, &H3, &H84, &H3, &H84, &H0, &HA0, &H0, &H40}
+    ' A 1000 x 1000 drawing with one polyline.
+    Private Shared ReadOnly CgmBytes As Byte() = CgmFile.Picture(0, 0, 1000, 1000).El(4, 1, CgmFile.I16(100, 100, 900, 900)).Finish()
 
     Private Const SvgText As String = "<svg xmlns=""http://www.w3.org/2000/svg"" xmlns:xlink=""http://www.w3.org/1999/xlink"" width=""40"" height=""30"">" &
         "<a xlink:href=""one.htm""><rect width=""20"" height=""10"" fill=""red""/></a>" &
@@ -27,8 +25,7 @@ Public Class ViewTests
 
     ' A CGM dropped on the Project tree (J4's way in); its Input node, selected.
     Private Shared Function InputNode(ByVal f As VBCGM.Form1, ByVal cgmPath As String) As TreeNode
-        Dim data As New DataObject(DataFormats.FileDrop, New String() {cgmPath})
-        CallPrivate(f, "TreeView1_DragDrop", f.TreeView1, New DragEventArgs(data, 0, 0, 0, DragDropEffects.All, DragDropEffects.All))
+        Drop(f, cgmPath)
         f.TreeView1.SelectedNode = f.TreeView1.Nodes(0).Nodes(0).LastNode
         Return f.TreeView1.SelectedNode
     End Function
@@ -51,18 +48,6 @@ Public Class ViewTests
         m.ShowDropDown()
         Pump(50)
         m.HideDropDown()
-    End Sub
-
-    ' Right-click on a node: the pointer is put on it and the tree's context menu pops up there.
-    Private Shared Sub RightClick(ByVal f As VBCGM.Form1, ByVal node As TreeNode, ByVal item As TD.SandBar.MenuButtonItem)
-        CallPrivate(f, "TreeView1_MouseEnter", f.TreeView1, EventArgs.Empty)
-        Dim p As New Point(node.Bounds.X + 4, node.Bounds.Y + node.Bounds.Height \ 2)
-        Cursor.Position = f.TreeView1.PointToScreen(p)
-        Pump(50)
-        f.ContextMenu1.Popup(f.TreeView1, p)
-        Assert.True(item.Visible)
-        Click(item)
-        CType(GetPrivate(f.ContextMenu1, "_menu"), ContextMenuStrip).Close()
     End Sub
 
     <Fact>
@@ -202,13 +187,18 @@ Public Class ViewTests
             OpenEditMenu(f)
             Assert.True(f.MenuItem6.Enabled AndAlso f.MenuItem19.Enabled)
 
-            ' The second link is picked, changed in the "New URL" box, and the editor closed.
+            ' The second link is picked and its "New URL" box cancelled, which leaves the file as it
+            ' was; then changed in the box, and the editor closed.
             Dim busy As Boolean = False
+            Dim asked As Integer = 0
+            Dim afterCancel As String = Nothing
             Answer = Function(d As Form)
                          Dim ed As VBCGM.edithyperlinks = TryCast(d, VBCGM.edithyperlinks)
                          If ed Is Nothing Then
                              Dim box As TextBox = d.Controls.OfType(Of TextBox).FirstOrDefault()
                              If box Is Nothing Then Return False
+                             asked += 1
+                             If asked = 1 Then Return False
                              box.Text = "three.htm"
                              d.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
                              Return True
@@ -220,12 +210,15 @@ Public Class ViewTests
                          ' Run after this tick: the closer answers the "New URL" box meanwhile.
                          ed.BeginInvoke(New Action(Sub()
                                                        CallPrivate(ed, "PictureBox1_Click", ed.PictureBox1, EventArgs.Empty)
+                                                       afterCancel = File.ReadAllText(svg)
+                                                       CallPrivate(ed, "PictureBox1_Click", ed.PictureBox1, EventArgs.Empty)
                                                        ed.Button1.PerformClick()
                                                    End Sub))
                          Return True
                      End Function
             Click(f.MenuItem6)
             Assert.Equal({"one.htm", "two.htm"}, listed)
+            Assert.Equal(SvgText, afterCancel)
             Assert.Equal(SvgText.Replace("two.htm", "three.htm"), File.ReadAllText(svg))
         Finally
             Answer = Nothing
@@ -249,7 +242,7 @@ Public Class ViewTests
                              If ok Then v.BtnOK.PerformClick() Else v.BtnCancel.PerformClick()
                              Return True
                          End Function
-                CallPrivate(f, "LinkLabel1_LinkClicked_1", f.LinkLabel1, New LinkLabelLinkClickedEventArgs(Nothing))
+                CallPrivate(f.LinkLabel1, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(f.LinkLabel1.Links(0)))
                 Assert.Equal(10000D, shown)
                 Assert.Equal(If(ok, 640, 10000), f.XViewport)
                 Assert.Equal(If(ok, 480, 10000), f.YViewport)
@@ -274,7 +267,7 @@ Public Class ViewTests
                              If ok Then z.BtnOK.PerformClick() Else z.BtnCancel.PerformClick()
                              Return True
                          End Function
-                CallPrivate(f, "LinkLabel5_LinkClicked", f.LinkLabel5, New LinkLabelLinkClickedEventArgs(Nothing))
+                CallPrivate(f.LinkLabel5, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(f.LinkLabel5.Links(0)))
                 Assert.Equal(ok, GetPrivate(f, "svgz"))
                 Assert.Equal(If(ok, 12.0, 0.0), GetPrivate(f, "svgzsize"))
                 Assert.Equal(Not ok, f.svgzdel)
@@ -302,7 +295,8 @@ Public Class ViewTests
                          End Function
                 Click(f.MenuItem23)
                 Assert.Equal(ok, GetPrivate(f, "debugmode"))
-                Assert.Equal(If(ok, "True", ""), New VBCGM.config(cfg).GetValue("debugmode"))
+                ' Saved as the single digit the start reads.
+                Assert.Equal(If(ok, "1", ""), New VBCGM.config(cfg).GetValue("debugmode"))
             Next
         Finally
             Answer = Nothing
@@ -335,9 +329,11 @@ Public Class ViewTests
     Sub J23_TestViewerShowsReferencePngAndConversion()
         Dim dir As String = NewFolder()
         File.WriteAllBytes(Path.Combine(dir, "d.cgm"), CgmBytes)
+        File.WriteAllBytes(Path.Combine(dir, "e.cgm"), CgmFile.Picture(0, 0, 1000, 1000).Bytes()) ' no END METAFILE
         Directory.CreateDirectory(Path.Combine(dir, "images"))
         Using b As New Bitmap(7, 5)
             b.Save(Path.Combine(dir, "images", "d.png"), Imaging.ImageFormat.Png)
+            b.Save(Path.Combine(dir, "images", "e.png"), Imaging.ImageFormat.Png)
         End Using
         Dim cwd As String = Environment.CurrentDirectory
         Environment.CurrentDirectory = dir  ' the viewer writes test.svg in the current folder
@@ -353,11 +349,18 @@ Public Class ViewTests
                      End Function
             t.Button1.PerformClick()
             Assert.Equal(dir, t.Text)
-            Assert.Equal({"d"}, t.CheckedListBox1.Items.Cast(Of String).ToArray())
-            t.CheckedListBox1.SelectedIndex = 0
+            Assert.Equal({"d", "e"}, t.CheckedListBox1.Items.Cast(Of String).OrderBy(Function(n) n).ToArray())
+            t.CheckedListBox1.SelectedItem = "d"
             Assert.Equal(New Size(7, 5), t.PictureBox1.Image.Size)
             Assert.True(PumpUntil(Function() ShowsPicture(t.AxWebBrowser1), 10))
             Assert.True(File.Exists(Path.Combine(dir, "test.svg")))
+
+            ' A broken drawing: its error is shown in the conversion pane, by the form's thread.
+            Dim writers As New HashSet(Of Integer)
+            AddHandler CType(GetPrivate(t.AxWebBrowser1, "_text"), TextBox).TextChanged, Sub() writers.Add(Threading.Thread.CurrentThread.ManagedThreadId)
+            t.CheckedListBox1.SelectedItem = "e"
+            Assert.True(PumpUntil(Function() ShownText(t.AxWebBrowser1).StartsWith("Truncated CGM file e.cgm"), 10))
+            Assert.Equal({Threading.Thread.CurrentThread.ManagedThreadId}, writers)
         Finally
             Answer = Nothing
             t.Dispose()

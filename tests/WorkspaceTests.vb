@@ -90,6 +90,20 @@ Public Class WorkspaceTests
                 Dim cfg As New VBCGM.config(ConfigPath())
                 Assert.DoesNotContain(ws, {"b1", "b2", "b3", "b4", "b5"}.Select(Function(k) cfg.GetValue(k)))
                 Assert.NotEqual("ws.qsb", f.b1.Text)
+
+                ' Load takes .cgm4 and upper-case names; after Save As, Save writes the file saved as.
+                Dim c As String = Touch(d, "c.cgm4"), big As String = Touch(d, "E.CGM")
+                File.WriteAllText(ws2, "<Batch><cgm>" & c & "</cgm><cgm>" & big & "</cgm></Batch>")
+                TestHost.Answer = ChooseFile(ws2)
+                TestHost.Click(f.MenuItem14)
+                Assert.Equal({"c.cgm4", "E.CGM"}, InputNames(f))
+                Dim ws3 As String = Path.Combine(d, "ws3.qsb")
+                TestHost.Answer = ChooseFile(ws3)
+                TestHost.Click(f.MenuItem16)
+                f.TreeView1.Nodes(0).Nodes(0).Nodes(0).Remove()
+                TestHost.Click(f.MenuItem15)
+                Assert.Equal("<Batch><cgm>" & big & "</cgm></Batch>", File.ReadAllText(ws3))
+                Assert.Equal("<Batch><cgm>" & c & "</cgm><cgm>" & big & "</cgm></Batch>", File.ReadAllText(ws2))
             Finally
                 f.Dispose()
             End Try
