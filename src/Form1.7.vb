@@ -329,11 +329,16 @@ Partial Public Class Form1
                 ' oversized conversion keeps running.
                 If (failure And t.IsAlive) And CheckBox4.Checked Then
                     t.Abort()
-                    ' Clearing the reference lets the block below start the next queued file on
-                    ' this same tick.
+                    ' The aborted worker only posts its error line, so waiting for it cannot block
+                    ' on the form. The timer restarts after that line, so the next queued file
+                    ' starts on a later tick and logs after it.
+                    t.Join()
                     t = Nothing
                     GC.Collect()
                     LogIt("Thread aborted by Timeout")
+                    Timer1.Stop()
+                    Me.BeginInvoke(New MethodInvoker(AddressOf Timer1.Start))
+                    Exit Sub
                 End If
 
             End If

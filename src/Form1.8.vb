@@ -432,10 +432,13 @@ Partial Public Class Form1
         Dim activ As New activate()
         activ.ShowDialog()
         ' A non-empty activate._sign after the dialog closes is taken as success. The menu item is
-        ' then hidden so activation cannot be repeated.
+        ' then hidden so activation cannot be repeated. Without it, the program ends here, back in
+        ' the main loop.
         If VBCGM.activate._sign <> "" Then
             MenuItem30.Visible = False
             QACTIVATED = True
+        Else
+            Application.Exit()
         End If
     End Sub
 

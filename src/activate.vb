@@ -17,11 +17,11 @@ Partial Public Class activate
         InitializeComponent()
 
         'Add any initialization after the InitializeComponent() call
-
+        LoadInfo()
     End Sub
 
     Private Sub Btn_1stCan_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_1stCan.Click
-        Application.Exit()
+        Close()
     End Sub
 
     Public Shared Sub LoadInfo()
@@ -136,7 +136,7 @@ Partial Public Class activate
     End Sub
 
     Private Sub Btn2ndCan_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn2ndCan.Click
-        Application.Exit()
+        Close()
     End Sub
 
     Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
@@ -245,7 +245,7 @@ Partial Public Class activate
         sb.Append("S/N:%20").Append(_pid).Append("%0D%0A")
         sb.Append("Request%20String:%20").Append(_macCode).Append("%0D%0A")
         ' The body text is already percent-encoded: %20 is a space and %0D%0A is a line break.
-        System.Diagnostics.Process.Start("mailto:support@vendor.example?Subject=activation&Body=" + sb.ToString)
+        System.Diagnostics.Process.Start("xdg-open", """mailto:support@vendor.example?Subject=activation&Body=" + sb.ToString + """")
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
@@ -257,9 +257,11 @@ Partial Public Class activate
     Private _exiting As Boolean = False
 
     Protected Overrides Sub OnClosing(ByVal e As System.ComponentModel.CancelEventArgs)
-        ' Closing the form without a verified Sign ends the whole application. Mono's
-        ' Application.Exit closes this form again, so the exit is started only once.
-        If _sign = "" AndAlso Not _exiting Then
+        ' Closing the form without a verified Sign ends the whole application. Shown as a dialog,
+        ' it only closes and its caller ends the program, since under Mono Application.Exit inside
+        ' a modal loop leaves Application.Run waiting. Mono's Application.Exit closes this form
+        ' again, so the exit is started only once.
+        If _sign = "" AndAlso Not _exiting AndAlso Not Modal Then
             _exiting = True
             Application.Exit()
         End If

@@ -138,30 +138,36 @@ Public Class ConvertTests
     End Sub
 
     <Fact>
-    Sub J8_ConversionOverTheTimeoutIsAborted()
-        Dim dir As String = TestHost.NewFolder()
-        Dim slow As String = Write(dir, "slow.cgm", Circles(150000))
+    Sub J8_ConversionOverTheTimeoutIsAbortedAndLoggedInItsOwnFolder()
+        Dim dir As String = TestHost.NewFolder(), dir2 As String = TestHost.NewFolder()
+        Dim slow As String = Write(dir, "slow.cgm", Circles(400000)), b As String = Write(dir2, "b.cgm", Small())
         Dim f As VBCGM.Form1 = TestHost.StartForm1()
         Try
             Assert.True(f.CheckBox4.Checked)
             f.memcombo.Text = "1000 mb"
-            f.timeoutcombo.Text = "0 sec"
-            Drop(f, slow)
-            f.tbbconvert.Strip.PerformClick()
-            Assert.True(TestHost.PumpUntil(Function() f.t IsNot Nothing AndAlso f.t.IsAlive, 10))
-            Dim worker As Threading.Thread = f.t
-            Assert.True(TestHost.PumpUntil(Function() Status(f) = "Done", 10))
-            Assert.True(worker.Join(5000))
-            TestHost.Pump(200)
-            Assert.Contains("Thread aborted by Timeout", f.TextBox1.Text)
-            Assert.Contains("Error during conversion: Thread was being aborted", f.TextBox1.Text)
-            Assert.Contains("Thread aborted by Timeout", File.ReadAllText(Path.Combine(dir, "convert.log")))
-            Assert.DoesNotContain("Conversion Completed Successfully", f.TextBox1.Text)
+            f.timeoutcombo.Text = "1 sec"
+            Drop(f, slow, b)
+            Convert(f, f.tbbconvert)
             Assert.False(File.Exists(Path.Combine(dir, "slow.svg")))
+            Assert.Equal("svg", Svg(Path.Combine(dir2, "b.svg")).LocalName)
+            ' Each folder's log holds its own file's lines, in order, and the Log tab both in turn.
+            Dim aborted As String() = {"Attempting Conversion: " & Path.Combine(dir, "slow.svg"), "Thread aborted by Timeout", "Error during conversion: Thread was being aborted"}
+            Dim converted As String() = {"Attempting Conversion: " & Path.Combine(dir2, "b.svg"), "Conversion Completed Successfully"}
+            InOrder(File.ReadAllText(Path.Combine(dir, "convert.log")), aborted)
+            InOrder(File.ReadAllText(Path.Combine(dir2, "convert.log")), converted)
+            InOrder(f.TextBox1.Text, aborted.Concat(converted).ToArray())
         Finally
             f.Dispose()
             File.Delete(slow)
         End Try
+    End Sub
+
+    Private Shared Sub InOrder(ByVal log As String, ByVal expected As String())
+        Dim lines As String() = log.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
+        Assert.Equal(expected.Length, lines.Length)
+        For k As Integer = 0 To lines.Length - 1
+            Assert.Contains(expected(k), lines(k))
+        Next
     End Sub
 
     <Fact>

@@ -131,7 +131,6 @@ Public Class MenuTests
     <Fact>
     Sub J25_ActivationStaysRefusingAndStoresNothing()
         Dim f As VBCGM.Form1 = TestHost.StartForm1()
-        f.Dispose()
         Assert.False(f.MenuItem30.Visible)
         Dim form As New VBCGM.activate()
         Try
@@ -153,7 +152,20 @@ Public Class MenuTests
             Assert.Equal("Activation - Error: OK", TestHost.Dialogs.Last())
             Assert.Equal("", VBCGM.activate._sign)
             Assert.Null(Microsoft.Win32.Registry.CurrentUser.OpenSubKey(VBCGM.activate.ProgramKey))
+            ' "Send email" hands the address with its subject and body to xdg-open; the form stays.
+            Using opener As New FakeOpener()
+                form.Button1.PerformClick()
+                Assert.Equal("mailto:support@vendor.example?Subject=activation&Body=S/N:%20%0D%0ARequest%20String:%20" & VBCGM.FileHelper.Generate_Machine() & "%0D%0A", opener.NextLine())
+            End Using
+            Assert.True(form.Visible)
+            ' Cancel in the dialog the program opens only closes it; its caller ends the program.
+            TestHost.Answer = Press("Cancel")
+            Dim dialog As New VBCGM.activate()
+            dialog.ShowDialog(f)
+            Assert.False(dialog.Visible)
+            Assert.False(f.IsDisposed)
         Finally
+            f.Dispose()
             TestHost.Answer = Nothing
             ' Dispose, not Close: closing it unactivated ends the whole application.
             form.Dispose()
