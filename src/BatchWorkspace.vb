@@ -8,18 +8,21 @@ Module BatchWorkspace
     Function LoadBatch(ByRef tree As windows.forms.treeview, ByVal filename As String) As Boolean
         Dim success As Boolean = True
         Try
-            ' Tree must have a root with at least two child groups; otherwise this throws and the
-            ' invalid-file message is shown.
-            tree.Nodes(0).Nodes(0).Nodes.Clear()
-            tree.Nodes(0).Nodes(1).Nodes.Clear()
-
             Dim xmlDoc As New System.Xml.XmlDocument
             ' Stops the parser from resolving any external resources referenced by the batch file.
             xmlDoc.XmlResolver = Nothing
             Dim sr As System.IO.StreamReader
             sr = System.IO.File.OpenText(filename)
-            xmlDoc.LoadXml(sr.ReadToEnd())
+            ' The file is closed before parsing, so a file that is not batch XML stays unlocked.
+            Dim batchText As String = sr.ReadToEnd()
             sr.Close()
+            xmlDoc.LoadXml(batchText)
+
+            ' Cleared once the file has been read, so a file that fails keeps the open workspace.
+            ' Tree must have a root with at least two child groups; otherwise this throws and the
+            ' invalid-file message is shown.
+            tree.Nodes(0).Nodes(0).Nodes.Clear()
+            tree.Nodes(0).Nodes(1).Nodes.Clear()
             For Each node As Object In xmlDoc.SelectNodes("//cgm")
                 Dim fi As New IO.FileInfo(node.innertext())
                 ' .cgm and .cgm4 in any case, as Add CGM takes them.

@@ -56,8 +56,9 @@ Public Class DCH
         MyConfig.Complete()
 
         For i As System.Int32 = 0 To Me.listFilters.Items.Count - 1
-            ' Matching is by substring against the saved list, so a missing key checks nothing.
-            If tmp.IndexOf(Me.listFilters.Items(i).ToString) <> -1 Then
+            ' Matching is by whole name against the saved list ("a.xsl;b.xslt;"), so a missing
+            ' key checks nothing and a.xsl is not taken for a.xslt.
+            If (";" & tmp).IndexOf(";" & Me.listFilters.Items(i).ToString & ";") <> -1 Then
                 'tmp contains item.item(i)
                 Me.listFilters.SetItemChecked(i, True)
             End If

@@ -50,9 +50,11 @@ Public Class DoTestForm
             ' folder C:\t with item a gives C:\t\images\a.png.
             fnamepng = Path.Combine(Path.Combine(_path, "images"), f & ".png")
             Try
-                ' The old picture is cleared first so a failed load doesn't leave the previous
-                ' drawing's picture showing.
+                ' The old picture is cleared and released first so a failed load doesn't leave the
+                ' previous drawing's picture showing, and its file is not kept locked.
+                Dim oldImage As Image = PictureBox1.Image
                 PictureBox1.Image = Nothing
+                If Not oldImage Is Nothing Then oldImage.Dispose()
                 PictureBox1.Image = Bitmap.FromFile(fnamepng)
             Catch ex As Exception
                 MsgBox(ex.Message)
@@ -156,6 +158,12 @@ Public Class DoTestForm
     End Sub
 
     Private Sub ct_OnFinish(ByVal s As String) Handles ct.OnFinish
+        ' Raised on the conversion thread: handed to the form's thread, which owns the timer and
+        ' the browser, so t is cleared there with the timer stopped.
+        If InvokeRequired Then
+            BeginInvoke(New convertthread.OnFinishEventHandler(AddressOf ct_OnFinish), s)
+            Exit Sub
+        End If
         Timer1.Stop()
         t = Nothing
         If s = "" Then

@@ -93,12 +93,13 @@ Partial Public Class Form1
                     Dim thePath As String = System.IO.Path.Combine(Application.StartupPath, "filters\" & filterToApply)
                     myxslt.Load(thePath)
 
-                    ' XPathDocument reads the whole file before the FileStream below truncates
-                    ' that same path. Swapping these two lines would transform an empty file.
+                    ' XPathDocument reads the whole file, and the filter writes into memory, so the
+                    ' output file is rewritten only once the transform has succeeded.
                     Dim myXpath As XPathDocument = New XPathDocument(OutputFile)
-                    Dim myWriter As System.IO.FileStream = New System.IO.FileStream(OutputFile, System.IO.FileMode.Create, System.IO.FileAccess.Write)
+                    Dim myWriter As System.IO.MemoryStream = New System.IO.MemoryStream
                     Try
                         myxslt.Transform(myXpath, myargs, myWriter, Nothing)
+                        System.IO.File.WriteAllBytes(OutputFile, myWriter.ToArray)
                     Finally
                         myWriter.Close()
                     End Try
@@ -118,13 +119,13 @@ Partial Public Class Form1
                 myContext.XmlResolver = Nothing
                 myContext.Load(myContextMenu)
 
-                ' An XPath query without a namespace manager only matches a defs element that has
-                ' no namespace. When none matches, a new defs is appended at the end of the root.
-                Dim defs As XmlElement = theSVG.SelectSingleNode("//defs")
+                ' The first defs element is matched by its local name, in the SVG namespace or none.
+                ' When none matches, a new SVG defs is appended at the end of the root.
+                Dim defs As XmlElement = theSVG.SelectSingleNode("//*[local-name()='defs']")
                 If Not IsNothing(defs) Then
                     defs.AppendChild(theSVG.ImportNode(myContext.DocumentElement, True))
                 Else
-                    theSVG.DocumentElement.AppendChild(theSVG.CreateElement("defs")).AppendChild(theSVG.ImportNode(myContext.DocumentElement, True))
+                    theSVG.DocumentElement.AppendChild(theSVG.CreateElement("defs", "http://www.w3.org/2000/svg")).AppendChild(theSVG.ImportNode(myContext.DocumentElement, True))
                 End If
 
                 Dim myScriptElement As XmlElement = theSVG.CreateElement("script", "http://www.w3.org/2000/svg")
@@ -390,9 +391,10 @@ Partial Public Class Form1
     End Sub
 
     Private Sub loadlayout()
+        Dim myReader As XmlTextReader
         Try
             If System.IO.File.Exists(System.IO.Path.Combine(Application.StartupPath, "layout.xml")) Then
-                Dim myReader As New XmlTextReader(System.IO.Path.Combine(Application.StartupPath, "layout.xml"))
+                myReader = New XmlTextReader(System.IO.Path.Combine(Application.StartupPath, "layout.xml"))
                 myReader.Read()
                 ' Layout.xml must hold a guilayout element containing bar and then dock, in that
                 ' order. On any mismatch the error is traced and the current layout stays.
@@ -414,6 +416,7 @@ Partial Public Class Form1
             End If
         Catch ex As Exception
             Trace.WriteLine(ex)
+            If Not myReader Is Nothing Then myReader.Close()
         End Try
     End Sub
 

@@ -36,16 +36,16 @@ Partial Public Class Form1
         If lastdate.Length > 0 Then
             lastdateArray = lastdate.Split("/"c)
             Try
-                ' Parsing assumes the stored short date is month/day/year separated by slashes:
+                ' The date is stored as month/day/year separated by slashes, whatever the culture:
                 ' index 2 is the year, 0 the month, 1 the day. A missing or non-numeric part
                 ' throws and falls into the fallback below.
                 tempdate = New DateTime(CInt(lastdateArray(2)), CInt(lastdateArray(0)), CInt(lastdateArray(1)))
             Catch ex As Exception
                 ' Fallback: use a fixed date, and overwrite the unreadable value with today's
-                ' short date so the next start parses a fresh value.
+                ' date as month/day/year so the next start parses a fresh value.
                 config1 = New config(Path.Combine(Application.StartupPath, "config.xml"))
                 tempdate = New DateTime(2004, 7, 22)
-                config1.SetValue("lastupdatecheck", Date.Now.ToShortDateString)
+                config1.SetValue("lastupdatecheck", Date.Now.ToString("M/d/yyyy", Globalization.CultureInfo.InvariantCulture))
                 config1.Complete()
             End Try
 
@@ -53,7 +53,7 @@ Partial Public Class Form1
             'make sure that date is at least 5 days away from now
 
             config1 = New config(Path.Combine(Application.StartupPath, "config.xml"))
-            config1.SetValue("lastupdatecheck", Date.Now.ToShortDateString)
+            config1.SetValue("lastupdatecheck", Date.Now.ToString("M/d/yyyy", Globalization.CultureInfo.InvariantCulture))
             config1.Complete()
 
             config1 = New config(Path.Combine(Application.StartupPath, "config.xml"))
@@ -142,7 +142,7 @@ Partial Public Class Form1
                 ' current.
                 If temp_date <= output Then
                     config1 = New config(Path.Combine(Application.StartupPath, "config.xml"))
-                    config1.SetValue("lastupdatecheck", Date.Now.ToShortDateString)
+                    config1.SetValue("lastupdatecheck", Date.Now.ToString("M/d/yyyy", Globalization.CultureInfo.InvariantCulture))
                     config1.SetValue("outdated", "n")
                     config1.Complete()
                     delegateUpToDate()
@@ -161,7 +161,7 @@ Partial Public Class Form1
 
             'write that we checked for the current date
             config1 = New config(Path.Combine(Application.StartupPath, "config.xml"))
-            config1.SetValue("lastupdatecheck", Date.Now.ToShortDateString)
+            config1.SetValue("lastupdatecheck", Date.Now.ToString("M/d/yyyy", Globalization.CultureInfo.InvariantCulture))
             config1.Complete()
         Else
             'just check if we are up to date
@@ -425,7 +425,6 @@ Partial Public Class Form1
                         End If
 
                         StatusBar1.progressBar.Value = relativePercent
-                        counter = counter + 1
                         tempfile = New FileInfo(myfilesEnumerator.Current)
 
                         'if we are here, then we have a cgm file not on the treeview
@@ -495,7 +494,8 @@ Partial Public Class Form1
                     Next
                     If OK Then
                         'update progressnstat
-                        Dim relativePercent As Integer = (counter / batchsize) * 100
+                        ' A folder with no CGM files counts as one, so 0 / 0 gives no NaN.
+                        Dim relativePercent As Integer = (counter / Math.Max(batchsize, 1)) * 100
                         ' Clamped to 100 for the same reason as with single files.
                         If (relativePercent > 100) Then
                             relativePercent = 100

@@ -286,12 +286,15 @@ Partial Public Class Form1
                     ' loaded.
                     Application.DoEvents()
                     ' The SVG tab has already been added at this point. If the file is missing,
-                    ' only the tree node is removed.
+                    ' the tab goes again with the tree node.
                     If IO.File.Exists(TreeView1.SelectedNode.Tag) Then
                         tdc.LoadSVG(TreeView1.SelectedNode.Tag)
                     Else
                         MessageBox.Show("Unable to find " & TreeView1.SelectedNode.Tag & " Please reconvert and try again", "Error - File", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        DocumentContainer1.RemoveDocument(tdc)
                         TreeView1.SelectedNode.Remove()
+                        ' No node is selected now, so the CGM branch below is not tried.
+                        Exit Sub
                     End If
                 Else
                     For Each dd As DockControl In Me.DocumentContainer1.Documents
@@ -306,9 +309,9 @@ Partial Public Class Form1
                 Dim viewname As String = IO.Path.GetFileNameWithoutExtension(TreeView1.SelectedNode.Tag.myfilename)
                 Dim exist As Boolean = False
                 For Each dd As DockControl In Me.DocumentContainer1.Documents
-                    ' CGM tabs are matched by file name only (myfilename), so a same-named file
-                    ' from another folder activates the existing tab instead of opening a new one.
-                    If dd.Tag = TreeView1.SelectedNode.Tag.myfilename Then
+                    ' CGM tabs are matched by the file's full path (mypath), so a same-named file
+                    ' from another folder gets a tab of its own.
+                    If dd.Tag = TreeView1.SelectedNode.Tag.mypath Then
                         exist = True
                     End If
                 Next
@@ -318,7 +321,7 @@ Partial Public Class Form1
                     If IO.File.Exists(TreeView1.SelectedNode.Tag.mypath) = True Then
                         Dim tdc As New previewtab
                         tdc.Text = viewname
-                        tdc.Tag = TreeView1.SelectedNode.Tag.myfilename
+                        tdc.Tag = TreeView1.SelectedNode.Tag.mypath
                         DocumentContainer1.AddDocument(tdc)
                         tdc.TabImage = Me.PicCGM.Image
                         tdc.Show()
@@ -333,7 +336,7 @@ Partial Public Class Form1
                     End If
                 Else
                     For Each dd As DockControl In Me.DocumentContainer1.Documents
-                        If dd.Tag = TreeView1.SelectedNode.Tag.myfilename Then
+                        If dd.Tag = TreeView1.SelectedNode.Tag.mypath Then
                             DocumentContainer1.ActiveDocument = dd
                         End If
                     Next

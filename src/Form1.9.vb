@@ -38,15 +38,14 @@ Partial Public Class Form1
 
         'Load batch
         If BatchWorkspace.LoadBatch(Me.TreeView1, OFDB.FileName) Then
-            ' The title shows the workspace name only when LoadBatch succeeds.
+            ' The title, the recent list and the status show the workspace only when LoadBatch
+            ' succeeds.
             Me.Text = "Quick.SVG 2005 - " & System.IO.Path.GetFileNameWithoutExtension(OFDB.FileName)
+            Me.RecentBatchAtTop(OFDB.FileName)
+            Me.StatusBar1.Panels(1).Text = "Workspace Loaded"
         Else
             Me.Text = "Quick.SVG 2005"
         End If
-
-        ' This runs whether or not the load succeeded.
-        Me.RecentBatchAtTop(OFDB.FileName)
-        Me.StatusBar1.Panels(1).Text = "Workspace Loaded"
     End Sub
 
     Private Sub MenuItem27_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem27.Activate
@@ -105,6 +104,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub MenuItem19_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem19.Activate
+        Dim tb As previewtab
         Try
             ' Decompress .svgz file into lock directory with the Name of the file with a prefixe of ~tmp and extension .xml
             Dim filename As String = System.IO.Path.GetFileNameWithoutExtension(TreeView1.SelectedNode.Tag)
@@ -119,7 +119,7 @@ Partial Public Class Form1
                 End If
             Next
             If Not Ok Then ' Open preview in a new tab
-                Dim tb As New previewtab
+                tb = New previewtab
                 tb.Text = filename
                 tb.Tag = filename & "(svgsource)"
                 tb.TabImage = PicSRC.Image
@@ -134,24 +134,30 @@ Partial Public Class Form1
                 ' gzip-compressed and decompressed.
                 If System.IO.Path.GetExtension(TreeView1.SelectedNode.Tag).ToLower = ".svg" Then
                     ' The preview works on a copy named "~tmp" plus the file name with an .xml
-                    ' extension, in the source's own folder. The tab keeps that path in lock.
+                    ' extension, in the source's own folder, which replaces one left by an earlier
+                    ' preview. The tab keeps that path in lock.
                     Dim tmpfile As String = IO.Path.Combine(System.IO.Path.GetDirectoryName(TreeView1.SelectedNode.Tag), "~tmp" & System.IO.Path.ChangeExtension(System.IO.Path.GetFileName(TreeView1.SelectedNode.Tag), "xml"))
-                    System.IO.File.Copy(TreeView1.SelectedNode.Tag, tmpfile)
+                    System.IO.File.Copy(TreeView1.SelectedNode.Tag, tmpfile, True)
                     tb.lock = tmpfile
                     tb.myview.Navigate(tmpfile)
                 Else
                     Dim mystr As System.IO.Stream = New ICSharpCode.SharpZipLib.GZip.GZipInputStream(System.IO.File.OpenRead(TreeView1.SelectedNode.Tag))
-                    Dim mystream As System.IO.FileStream = System.IO.File.Create(IO.Path.Combine(System.IO.Path.GetDirectoryName(TreeView1.SelectedNode.Tag), "~tmp" & System.IO.Path.ChangeExtension(System.IO.Path.GetFileName(TreeView1.SelectedNode.Tag), "xml")))
+                    Dim mystream As System.IO.FileStream
                     ' Copies in 4096-byte blocks. Read returning 0 marks the end of the
-                    ' decompressed data.
-                    Dim data2(4095) As Byte
-                    Dim count As Integer = mystr.Read(data2, 0, data2.Length)
-                    Do While count > 0
-                        mystream.Write(data2, 0, count)
-                        count = mystr.Read(data2, 0, data2.Length)
-                    Loop
-                    mystr.Close()
-                    mystream.Close()
+                    ' decompressed data. Both streams are closed even when the temp file cannot be
+                    ' made or reading fails.
+                    Try
+                        mystream = System.IO.File.Create(IO.Path.Combine(System.IO.Path.GetDirectoryName(TreeView1.SelectedNode.Tag), "~tmp" & System.IO.Path.ChangeExtension(System.IO.Path.GetFileName(TreeView1.SelectedNode.Tag), "xml")))
+                        Dim data2(4095) As Byte
+                        Dim count As Integer = mystr.Read(data2, 0, data2.Length)
+                        Do While count > 0
+                            mystream.Write(data2, 0, count)
+                            count = mystr.Read(data2, 0, data2.Length)
+                        Loop
+                    Finally
+                        mystr.Close()
+                        If Not mystream Is Nothing Then mystream.Close()
+                    End Try
                     Dim tmpfilesvg As String = IO.Path.Combine(System.IO.Path.GetDirectoryName(TreeView1.SelectedNode.Tag), "~tmp" & System.IO.Path.ChangeExtension(System.IO.Path.GetFileName(TreeView1.SelectedNode.Tag), "xml"))
                     tb.lock = tmpfilesvg
                     tb.myview.Navigate(tmpfilesvg)
@@ -170,6 +176,8 @@ Partial Public Class Form1
         Catch ex As Exception
             MessageBox.Show("Unable to open source", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             System.Diagnostics.Trace.WriteLine(ex.ToString)
+            ' The tab made for this source goes again, so a later try opens it anew.
+            If Not tb Is Nothing Then Me.DocumentContainer1.RemoveDocument(tb)
         End Try
 
     End Sub
@@ -182,6 +190,7 @@ Partial Public Class Form1
 
     Private Sub MenuItem20_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles old_MenuItem20.Activate
         Dim filename As String
+        Dim tb As previewtab
 
         Try
             filename = System.IO.Path.GetFileNameWithoutExtension(TreeView1.SelectedNode.Tag)
@@ -193,7 +202,7 @@ Partial Public Class Form1
                 End If
             Next
             If Not ok Then ' Open preview in a new tab
-                Dim tb As New previewtab
+                tb = New previewtab
                 Dim lock As String
                 Dim myxml As XmlDocument
                 tb.Text = filename
@@ -205,7 +214,7 @@ Partial Public Class Form1
 
                 Application.DoEvents()
 
-                If System.IO.Path.GetExtension(TreeView1.SelectedNode.Tag) = ".svg" Then
+                If System.IO.Path.GetExtension(TreeView1.SelectedNode.Tag).ToLower = ".svg" Then
                     lock = IO.Path.Combine(IO.Path.GetDirectoryName(TreeView1.SelectedNode.Tag), "~tmp" & System.IO.Path.ChangeExtension(System.IO.Path.GetFileName(TreeView1.SelectedNode.Tag), "xml"))
                     ' File.Copy without overwrite throws if the target exists, so a temp file left
                     ' by an earlier preview is deleted first.
@@ -258,6 +267,8 @@ Partial Public Class Form1
         Catch ex As Exception
             MessageBox.Show("Unable to open source", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             System.Diagnostics.Trace.WriteLine(ex)
+            ' The tab made for this source goes again, so a later try opens it anew.
+            If Not tb Is Nothing Then Me.DocumentContainer1.RemoveDocument(tb)
         End Try
     End Sub
 
@@ -637,6 +648,9 @@ Partial Public Class Form1
                 Else
                     DockControl3.Font = CType(tmpFont2.Clone, Font)
                 End If
+                ' The controls keep clones, so the two templates go here.
+                tmpFont.Dispose()
+                tmpFont2.Dispose()
             End If
         Catch ex As Exception
 

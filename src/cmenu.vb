@@ -172,8 +172,10 @@ Public Class cmenu
             fileModified = False
             Return True
         Catch ex As Exception
-            ' On failure the tree is replaced by a blank menu.
+            ' On failure the tree is replaced by a blank menu with no file name, so Save asks
+            ' where to write it.
             MessageBox.Show("This is not a valid context menu xml file.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            myFileName = ""
             BuildTree(Nothing)
             Return False
         End Try
@@ -302,11 +304,12 @@ Public Class cmenu
 
     ''' <summary>
     ''' Selects the node under the pointer so the context menu acts on it. Clicking empty space
-    ''' clears the selection.
+    ''' clears the selection, and the menu entries follow it.
     ''' </summary>
     Private Sub TreeView1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TreeView1.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
             TreeView1.SelectedNode = TreeView1.GetNodeAt(New Point(e.X, e.Y))
+            UpdateButtonState()
         End If
     End Sub
 
@@ -359,6 +362,7 @@ Public Class cmenu
         ' The root is never removed.
         If IsNothing(TreeView1.SelectedNode) = False AndAlso TreeView1.SelectedNode.Parent Is Nothing = False Then
             TreeView1.SelectedNode.Remove()
+            fileModified = True
         End If
     End Sub
 
@@ -539,6 +543,7 @@ Public Class cmenu
         parentNode.Nodes.Insert(idx - 1, node)
         TreeView1.SelectedNode = node
         node.EnsureVisible()
+        fileModified = True
     End Sub
 
     ''' <summary>
@@ -553,6 +558,7 @@ Public Class cmenu
         parentNode.Nodes.Insert(idx + 1, node)
         TreeView1.SelectedNode = node
         node.EnsureVisible()
+        fileModified = True
     End Sub
 
     Private Sub MenuItem13_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem13.Click

@@ -16,6 +16,9 @@ Partial Public Class edithyperlinks
             Dim sr As StreamReader = System.IO.File.OpenText(svgpath)
             Dim test As String = sr.ReadToEnd()
             sr.Close()
+            ' Kept before the scan, so the links listed before a failing one can still be edited.
+            mypath = svgpath
+            mysvg = test
             Dim mypos As Integer = 0
             ' Each search resumes from the last value, so each attribute is listed once; the loop
             ' ends when IndexOf returns -1.
@@ -28,8 +31,6 @@ Partial Public Class edithyperlinks
                     ListBox1.Items.Add(New Hyper(test.Substring(mypos, test.IndexOf(""""c, mypos + 1) - mypos), mypos))
                 End If
             Loop Until mypos = -1
-            mypath = svgpath
-            mysvg = test
         Catch
             MessageBox.Show("Error in finding hyperlinks", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -57,14 +58,14 @@ Partial Public Class edithyperlinks
             Dim newvalue As String = InputBox("New URL", "Change URL", ListBox1.SelectedItem.mystring)
             ' Cancel returns "", so the file is left alone.
             If newvalue = "" Then Exit Sub
-            ' Open file
-            System.IO.File.Delete(mypath)
             ' Text before the value and from its closing quote on is kept, so only the quoted
             ' value changes.
             Dim first As String = mysvg.Substring(0, ListBox1.SelectedItem.mypos)
             Dim second As String = mysvg.Substring(mysvg.IndexOf(""""c, ListBox1.SelectedItem.mypos))
             mysvg = first + newvalue + second
 
+            ' Open file, once the new text is made
+            System.IO.File.Delete(mypath)
             sw = System.IO.File.CreateText(mypath)
             ' Add text
             sw.Write(mysvg)

@@ -253,13 +253,18 @@ Public Class ConvertTests
             File.Delete(UiHelp.ConfigPath())
             Dim f As VBCGM.Form1 = TestHost.StartForm1()
             Try
-                ' In DCH both are ticked, the second is moved up with the arrow button, then OK.
+                ' In DCH both are ticked, the second is moved up, down and up again with the arrow
+                ' buttons, then OK.
                 TestHost.Answer = Function(d As Form)
                                       Dim h As VBCGM.DCH = TryCast(d, VBCGM.DCH)
                                       If h Is Nothing Then Return False
                                       order = String.Concat(h.listFilters.Items.Cast(Of String).Reverse().Select(Function(n) n.Substring(0, 1)))
                                       h.listFilters.SetItemChecked(0, True)
                                       h.listFilters.SetItemChecked(1, True)
+                                      h.listFilters.SelectedIndex = 1
+                                      h.Button3.PerformClick()
+                                      h.listFilters.SelectedIndex = 0
+                                      h.Button4.PerformClick()
                                       h.listFilters.SelectedIndex = 1
                                       h.Button3.PerformClick()
                                       h.Button1.PerformClick()
@@ -275,8 +280,28 @@ Public Class ConvertTests
                 Assert.Equal("a.cgm", root.GetAttribute("data-file"))
                 Assert.Equal(a.GetHashCode().ToString(), root.GetAttribute("data-seed"))
                 Assert.Equal("g", root.FirstChild.LocalName)
+
+                ' A filter that fails at run time is reported; the drawing stays, and the other
+                ' filters still apply to it.
+                File.WriteAllText(Path.Combine(filters, "w.xsl"), "<xsl:stylesheet version='1.0' xmlns:xsl='http://www.w3.org/1999/XSL/Transform'>" & _
+                    "<xsl:template match='/'><xsl:message terminate='yes'>stop</xsl:message></xsl:template></xsl:stylesheet>")
+                TestHost.Answer = Function(d As Form)
+                                      Dim h As VBCGM.DCH = TryCast(d, VBCGM.DCH)
+                                      If h Is Nothing Then Return False
+                                      h.listFilters.SetItemChecked(h.listFilters.Items.IndexOf("w.xsl"), True)
+                                      h.Button1.PerformClick()
+                                      Return True
+                                  End Function
+                TestHost.Click(f.MenuItem18)
+                TestHost.Dialogs.Clear()
+                Convert(f, f.tbbconvert)
+                Assert.Contains(TestHost.Dialogs, Function(t) t.StartsWith("Error - Transforming"))
+                root = Svg(Path.Combine(dir, "a.svg"))
+                Assert.Equal("xy", String.Concat(root.GetAttribute("data-order").OrderBy(Function(c) c)))
+                Assert.Equal("g", root.FirstChild.LocalName)
             Finally
                 f.Dispose()
+                File.Delete(Path.Combine(filters, "w.xsl"))
                 File.Delete(Path.Combine(filters, "x.xsl"))
                 File.Delete(Path.Combine(filters, "y.xsl"))
                 If made Then Directory.Delete(filters)
@@ -367,6 +392,52 @@ Public Class ConvertTests
                 Dim editor As New VBCGM.cmenu
                 editor.ShowDialog()
                 Assert.Equal(1, TestHost.Dialogs.Where(Function(t) t.StartsWith("Save:")).Count())
+
+                ' The editor once more (menu.xml loads), with steps run in it, then closed; a
+                ' question to save is answered "No".
+                Dim junk As String = Path.Combine(dir, "junk.xml")
+                File.WriteAllText(junk, "junk")
+                Dim edit = Sub(steps As Action(Of VBCGM.cmenu))
+                               Dim m As New VBCGM.cmenu
+                               TestHost.Answer = Function(d As Form)
+                                                     If d.Text = "Save" Then Return UiHelp.Press("No")(d)
+                                                     If d.Text = "Open" Then Return UiHelp.ChooseFile(junk)(d)
+                                                     If d IsNot m Then Return False
+                                                     If opened.Contains(d) Then Return True
+                                                     opened.Add(d)
+                                                     m.BeginInvoke(New Action(Sub()
+                                                                                  steps(m)
+                                                                                  m.Button2.PerformClick()
+                                                                              End Sub))
+                                                     Return True
+                                                 End Function
+                               m.ShowDialog()
+                           End Sub
+                ' A move up, a move down and a removal are each asked about on Close.
+                TestHost.Dialogs.Clear()
+                For Each change As Action(Of VBCGM.cmenu) In {Sub(m As VBCGM.cmenu) m.MenuItem15.PerformClick(), Sub(m As VBCGM.cmenu) m.MenuItem16.PerformClick(), Sub(m As VBCGM.cmenu) m.Button7.PerformClick()}
+                    edit(Sub(m)
+                             m.TreeView1.SelectedNode = m.TreeView1.Nodes(0).Nodes(1)
+                             change(m)
+                         End Sub)
+                Next
+                Assert.Equal(3, TestHost.Dialogs.Where(Function(t) t.StartsWith("Save:")).Count())
+                ' A right-click on empty space turns the insert entries off; after a file that
+                ' fails to load, Save asks where to write and menu.xml stays as it was.
+                Dim inserts As Boolean = True
+                Dim kept As String = File.ReadAllText(menu)
+                TestHost.Dialogs.Clear()
+                edit(Sub(m)
+                         TestHost.CallPrivate(m.TreeView1, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, 5, m.TreeView1.Height - 5, 0))
+                         inserts = m.MenuItem1.Enabled OrElse m.MenuItem5.Enabled OrElse m.MenuItem9.Enabled
+                         m.Button5.PerformClick()
+                         m.TreeView1.SelectedNode = m.TreeView1.Nodes(0)
+                         m.MenuItem3.PerformClick()
+                         m.Button1.PerformClick()
+                     End Sub)
+                Assert.False(inserts)
+                Assert.Contains(TestHost.Dialogs, Function(t) t.StartsWith("Save As"))
+                Assert.Equal(kept, File.ReadAllText(menu))
 
                 ' Unticked: neither the filters nor the menu are applied.
                 f.CheckBox3.Checked = False

@@ -72,7 +72,7 @@ Public Class ViewTests
             Assert.Equal(1, f.TreeView1.Nodes(0).Nodes(1).Nodes.Count)
 
             ' Double-click: the Output node's tab is brought forward, not doubled; an Input node
-            ' opens its CGM in a tab tagged with the file name.
+            ' opens its CGM in a tab tagged with the file's path.
             f.DocumentContainer1.ActiveDocument = f.DockControl1
             f.TreeView1.SelectedNode = f.TreeView1.Nodes(0).Nodes(1).Nodes(0)
             CallPrivate(f, "TreeView1_DoubleClick", f.TreeView1, EventArgs.Empty)
@@ -80,8 +80,8 @@ Public Class ViewTests
             Assert.Equal(1, f.DocumentContainer1.Documents.Count(Function(d) svg.Equals(d.Tag)))
             f.TreeView1.SelectedNode = f.TreeView1.Nodes(0).Nodes(0).Nodes(0)
             CallPrivate(f, "TreeView1_DoubleClick", f.TreeView1, EventArgs.Empty)
-            Assert.Same(Tab(f, "pic.cgm"), f.DocumentContainer1.ActiveDocument)
-            Assert.Equal(cgm, ShownText(Tab(f, "pic.cgm").myview))
+            Assert.Same(Tab(f, cgm), f.DocumentContainer1.ActiveDocument)
+            Assert.Equal(cgm, ShownText(Tab(f, cgm).myview))
 
             ' A fresh Output node double-clicked opens its SVG; a missing one is reported and goes.
             File.WriteAllText(Path.Combine(dir, "b.svg"), SvgText)
@@ -93,6 +93,11 @@ Public Class ViewTests
             CallPrivate(f, "TreeView1_DoubleClick", f.TreeView1, EventArgs.Empty)
             Assert.Contains(Dialogs, Function(d) d.StartsWith("Error - File"))
             Assert.Null(gone.TreeView)
+            ' Its tab goes too, so once the file is there again a new node opens it.
+            File.WriteAllText(Path.Combine(dir, "gone.svg"), SvgText)
+            OutputNode(f, Path.Combine(dir, "gone.svg"))
+            CallPrivate(f, "TreeView1_DoubleClick", f.TreeView1, EventArgs.Empty)
+            Assert.True(ShowsPicture(Tab(f, Path.Combine(dir, "gone.svg")).myview))
         Finally
             f.Dispose()
             Directory.Delete(dir, True)
@@ -113,8 +118,10 @@ Public Class ViewTests
             ' Edit > SVG Source on an SVG.
             OutputNode(f, svg)
             OpenEditMenu(f)
-            Click(f.MenuItem19)
+            ' A temp copy left by an earlier preview is replaced.
             Dim tmp As String = Path.Combine(dir, "~tmpa.xml")
+            File.WriteAllText(tmp, "left by an earlier preview")
+            Click(f.MenuItem19)
             Dim t As VBCGM.previewtab = Tab(f, "a(svgsource)")
             Assert.Same(t, f.DocumentContainer1.ActiveDocument)
             Assert.Equal(SvgText, File.ReadAllText(tmp))
@@ -136,6 +143,14 @@ Public Class ViewTests
             Assert.Contains("two.htm", ShownText(t.myview))
             Click(f.mnuItem7)
             Assert.False(File.Exists(tmp))
+
+            ' A source that is gone is reported, and its tab goes too.
+            File.Delete(svg)
+            OutputNode(f, svg)
+            Dialogs.Clear()
+            Click(f.MenuItem19)
+            Assert.Contains(Dialogs, Function(d) d.StartsWith("Error"))
+            Assert.Null(Tab(f, "a(svgsource)"))
         Finally
             f.Dispose()
             Directory.Delete(dir, True)
@@ -209,10 +224,13 @@ Public Class ViewTests
                          ed.ListBox1.SelectedIndex = 1
                          ' Run after this tick: the closer answers the "New URL" box meanwhile.
                          ed.BeginInvoke(New Action(Sub()
-                                                       CallPrivate(ed, "PictureBox1_Click", ed.PictureBox1, EventArgs.Empty)
-                                                       afterCancel = File.ReadAllText(svg)
-                                                       CallPrivate(ed, "PictureBox1_Click", ed.PictureBox1, EventArgs.Empty)
-                                                       ed.Button1.PerformClick()
+                                                       Try
+                                                           CallPrivate(ed, "PictureBox1_Click", ed.PictureBox1, EventArgs.Empty)
+                                                           afterCancel = File.ReadAllText(svg)
+                                                           CallPrivate(ed, "PictureBox1_Click", ed.PictureBox1, EventArgs.Empty)
+                                                       Finally
+                                                           ed.Button1.PerformClick()
+                                                       End Try
                                                    End Sub))
                          Return True
                      End Function
@@ -220,6 +238,18 @@ Public Class ViewTests
             Assert.Equal({"one.htm", "two.htm"}, listed)
             Assert.Equal(SvgText, afterCancel)
             Assert.Equal(SvgText.Replace("two.htm", "three.htm"), File.ReadAllText(svg))
+
+            ' A last link left without its closing quote is reported; the links listed before it
+            ' can still be changed.
+            Dim unfinished As String = SvgText.Replace("</svg>", "<a xlink:href=""four.htm></a></svg>")
+            File.WriteAllText(svg, unfinished)
+            busy = False
+            asked = 1
+            Dialogs.Clear()
+            Click(f.MenuItem6)
+            Assert.Contains(Dialogs, Function(d) d.StartsWith("Error"))
+            Assert.Equal({"one.htm", "two.htm"}, listed)
+            Assert.Equal(unfinished.Replace("two.htm", "three.htm"), File.ReadAllText(svg))
         Finally
             Answer = Nothing
             f.Dispose()
@@ -351,6 +381,10 @@ Public Class ViewTests
             Assert.Equal(dir, t.Text)
             Assert.Equal({"d", "e"}, t.CheckedListBox1.Items.Cast(Of String).OrderBy(Function(n) n).ToArray())
             t.CheckedListBox1.SelectedItem = "d"
+            ' The worker hands its finish to the form's thread: ended, it has not cleared t itself.
+            Dim worker As Threading.Thread = GetPrivate(t, "t")
+            Assert.True(worker.Join(10000))
+            Assert.Same(worker, GetPrivate(t, "t"))
             Assert.Equal(New Size(7, 5), t.PictureBox1.Image.Size)
             Assert.True(PumpUntil(Function() ShowsPicture(t.AxWebBrowser1), 10))
             Assert.True(File.Exists(Path.Combine(dir, "test.svg")))

@@ -104,6 +104,11 @@ Public Class WorkspaceTests
                 TestHost.Click(f.MenuItem15)
                 Assert.Equal("<Batch><cgm>" & big & "</cgm></Batch>", File.ReadAllText(ws3))
                 Assert.Equal("<Batch><cgm>" & c & "</cgm><cgm>" & big & "</cgm></Batch>", File.ReadAllText(ws2))
+
+                ' A file that is not a workspace is refused and leaves the open one as it was.
+                TestHost.Answer = ChooseFile(Touch(d, "bad.qsb"))
+                TestHost.Click(f.MenuItem14)
+                Assert.Equal({"E.CGM"}, InputNames(f))
             Finally
                 f.Dispose()
             End Try
