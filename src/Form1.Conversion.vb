@@ -1,4 +1,3 @@
-Imports CGM2SVG
 Imports Microsoft.Win32
 Imports System.Xml
 Imports System.Xml.XPath

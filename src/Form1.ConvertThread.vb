@@ -1,5 +1,3 @@
-Imports CGM2SVG.CGM2SVG
-
 Imports System.IO
 Imports System.Runtime.InteropServices
 

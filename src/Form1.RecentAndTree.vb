@@ -1,5 +1,3 @@
-Imports CGM
-Imports CGM.SVG
 Imports System.Xml
 Imports System.Xml.Xsl
 Imports TD.SandBar

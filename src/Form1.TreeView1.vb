@@ -1,6 +1,5 @@
 Option Strict Off
 Option Explicit On 
-Imports Microsoft.VisualBasic.Compatibility
 Imports System.Windows.Forms
 
 Partial Public Class Form1

@@ -4,13 +4,10 @@ Imports System.Timers
 Imports System.Runtime.Remoting
 Imports System.Runtime.InteropServices
 Imports VBCGM.CGM2SVG
-Imports VBCGM.SVG2PPT
-Imports VBCGM.SVGObj
 Imports ICSharpCode.SharpZipLib.Zip
 Imports System.IO
 Imports System.Net
 Imports System.Collections.ArrayList
-Imports VBCGM.MetaLine
 Imports TD.SandBar
 Imports System.Globalization
 
