@@ -12,10 +12,10 @@ Partial Public Class Form1
         Me.SFD = New System.Windows.Forms.SaveFileDialog()
         Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
         Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
-        Me.old_MenuItem1 = New TD.SandBar.MenuButtonItem()
-        Me.old_MenuItem31 = New TD.SandBar.MenuButtonItem()
-        Me.old_MenuItem20 = New TD.SandBar.MenuButtonItem()
-        Me.old_Mnutreecompare = New TD.SandBar.MenuButtonItem()
+        Me.MenuItem1 = New TD.SandBar.MenuButtonItem()
+        Me.MenuItem31 = New TD.SandBar.MenuButtonItem()
+        Me.MenuItem20 = New TD.SandBar.MenuButtonItem()
+        Me.Mnutreecompare = New TD.SandBar.MenuButtonItem()
         Me.StatusBarPanel1 = New System.Windows.Forms.StatusBarPanel()
         Me.StatusBarPanel2 = New System.Windows.Forms.StatusBarPanel()
         Me.smenLoadCGM = New System.Windows.Forms.MenuItem()
@@ -126,10 +126,10 @@ Partial Public Class Form1
         Me.tbbStop = New TD.SandBar.ButtonItem()
         Me.tbbhelp = New TD.SandBar.ButtonItem()
         Me.imlbatch = New System.Windows.Forms.ImageList(Me.components)
-        Me.MenuItem1 = New TD.SandBar.MenuButtonItem()
-        Me.MenuItem31 = New TD.SandBar.MenuButtonItem()
-        Me.MenuItem20 = New TD.SandBar.MenuButtonItem()
-        Me.Mnutreecompare = New TD.SandBar.MenuButtonItem()
+        Me.old_MenuItem1 = New TD.SandBar.MenuButtonItem()
+        Me.old_MenuItem31 = New TD.SandBar.MenuButtonItem()
+        Me.old_MenuItem20 = New TD.SandBar.MenuButtonItem()
+        Me.old_Mnutreecompare = New TD.SandBar.MenuButtonItem()
         Me.ImLnew = New System.Windows.Forms.ImageList(Me.components)
         Me.SandDockManager1 = New TD.SandDock.SandDockManager()
         Me.leftSandDock = New TD.SandDock.DockContainer()
@@ -182,29 +182,29 @@ Partial Public Class Form1
         Me.ImageList1.ImageStream = CType(resources.GetObject("ImageList1.ImageStream"), System.Windows.Forms.ImageListStreamer)
         Me.ImageList1.TransparentColor = System.Drawing.Color.Transparent
         '
-        'old_MenuItem1
+        'MenuItem1
         '
-        Me.old_MenuItem1.Image = CType(resources.GetObject("old_MenuItem1.Image"), System.Drawing.Image)
-        Me.old_MenuItem1.Text = "Remove Selected"
-        Me.old_MenuItem1.Visible = False
+        Me.MenuItem1.Image = CType(resources.GetObject("MenuItem1.Image"), System.Drawing.Image)
+        Me.MenuItem1.Text = "Remove Selected"
+        Me.MenuItem1.Visible = False
         '
-        'old_MenuItem31
+        'MenuItem31
         '
-        Me.old_MenuItem31.Image = CType(resources.GetObject("old_MenuItem31.Image"), System.Drawing.Image)
-        Me.old_MenuItem31.Text = "Convert Selected"
-        Me.old_MenuItem31.Visible = False
+        Me.MenuItem31.Image = CType(resources.GetObject("MenuItem31.Image"), System.Drawing.Image)
+        Me.MenuItem31.Text = "Convert Selected"
+        Me.MenuItem31.Visible = False
         '
-        'old_MenuItem20
+        'MenuItem20
         '
-        Me.old_MenuItem20.Image = CType(resources.GetObject("old_MenuItem20.Image"), System.Drawing.Image)
-        Me.old_MenuItem20.Text = "View Source"
-        Me.old_MenuItem20.Visible = False
+        Me.MenuItem20.Image = CType(resources.GetObject("MenuItem20.Image"), System.Drawing.Image)
+        Me.MenuItem20.Text = "View Source"
+        Me.MenuItem20.Visible = False
         '
-        'old_Mnutreecompare
+        'Mnutreecompare
         '
-        Me.old_Mnutreecompare.Image = CType(resources.GetObject("old_Mnutreecompare.Image"), System.Drawing.Image)
-        Me.old_Mnutreecompare.Text = "Compare to CGM"
-        Me.old_Mnutreecompare.Visible = False
+        Me.Mnutreecompare.Image = CType(resources.GetObject("Mnutreecompare.Image"), System.Drawing.Image)
+        Me.Mnutreecompare.Text = "Compare to CGM"
+        Me.Mnutreecompare.Visible = False
         '
         'StatusBarPanel1
         '
@@ -972,7 +972,7 @@ Partial Public Class Form1
         '
         'ContextMenu1
         '
-        Me.ContextMenu1.MenuItems.AddRange(New TD.SandBar.MenuButtonItem() {Me.old_MenuItem1, Me.old_MenuItem20, Me.old_MenuItem31, Me.old_Mnutreecompare, Me.MnuButclearall})
+        Me.ContextMenu1.MenuItems.AddRange(New TD.SandBar.MenuButtonItem() {Me.MenuItem1, Me.MenuItem20, Me.MenuItem31, Me.Mnutreecompare, Me.MnuButclearall})
         Me.ContextMenu1.Text = "ContextMenu1"
         '
         'MnuButclearall
@@ -1079,25 +1079,25 @@ Partial Public Class Form1
         Me.imlbatch.ImageStream = CType(resources.GetObject("imlbatch.ImageStream"), System.Windows.Forms.ImageListStreamer)
         Me.imlbatch.TransparentColor = System.Drawing.Color.Empty
         '
-        'MenuItem1
+        'old_MenuItem1
         '
-        Me.MenuItem1.Image = CType(resources.GetObject("MenuItem1.Image"), System.Drawing.Image)
-        Me.MenuItem1.Text = "Remove Selected"
+        Me.old_MenuItem1.Image = CType(resources.GetObject("old_MenuItem1.Image"), System.Drawing.Image)
+        Me.old_MenuItem1.Text = "Remove Selected"
         '
-        'MenuItem31
+        'old_MenuItem31
         '
-        Me.MenuItem31.Image = CType(resources.GetObject("MenuItem31.Image"), System.Drawing.Image)
-        Me.MenuItem31.Text = "Convert Selected"
+        Me.old_MenuItem31.Image = CType(resources.GetObject("old_MenuItem31.Image"), System.Drawing.Image)
+        Me.old_MenuItem31.Text = "Convert Selected"
         '
-        'MenuItem20
+        'old_MenuItem20
         '
-        Me.MenuItem20.Image = CType(resources.GetObject("MenuItem20.Image"), System.Drawing.Image)
-        Me.MenuItem20.Text = "View Source"
+        Me.old_MenuItem20.Image = CType(resources.GetObject("old_MenuItem20.Image"), System.Drawing.Image)
+        Me.old_MenuItem20.Text = "View Source"
         '
-        'Mnutreecompare
+        'old_Mnutreecompare
         '
-        Me.Mnutreecompare.Image = CType(resources.GetObject("Mnutreecompare.Image"), System.Drawing.Image)
-        Me.Mnutreecompare.Text = "Compare to CGM"
+        Me.old_Mnutreecompare.Image = CType(resources.GetObject("old_Mnutreecompare.Image"), System.Drawing.Image)
+        Me.old_Mnutreecompare.Text = "Compare to CGM"
         '
         'ImLnew
         '

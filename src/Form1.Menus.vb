@@ -188,7 +188,7 @@ Partial Public Class Form1
         myform.Dispose()
     End Sub
 
-    Private Sub MenuItem20_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles old_MenuItem20.Activate
+    Private Sub MenuItem20_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem20.Activate
         Dim filename As String
         Dim tb As previewtab
 
@@ -365,7 +365,7 @@ Partial Public Class Form1
     'Opens the compare form 
     '********************************************************************************
 
-    Private Sub Mnutreecompare_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles old_Mnutreecompare.Activate
+    Private Sub Mnutreecompare_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Mnutreecompare.Activate
         Dim mylist As New ArrayList
         ' Only the selected node's Tag is passed to the compare form.
         mylist.Add(Me.TreeView1.SelectedNode.Tag)
@@ -541,27 +541,27 @@ Partial Public Class Form1
                     ' The input group is recognised by reference, while the output group is
                     ' recognised by its "Output" text.
                     If TreeView1.SelectedNode.Parent Is TreeView1.Nodes(0).Nodes(0) Then
-                        Me.old_MenuItem31.Visible = True
-                        Me.old_MenuItem20.Visible = False
-                        Me.old_Mnutreecompare.Visible = False
-                        Me.old_MenuItem1.Visible = True
+                        Me.MenuItem31.Visible = True
+                        Me.MenuItem20.Visible = False
+                        Me.Mnutreecompare.Visible = False
+                        Me.MenuItem1.Visible = True
                         MnuButclearall.Visible = False
                     Else
                         If TreeView1.SelectedNode.Parent.Text = "Output" Then
-                            Me.old_MenuItem1.Visible = True
+                            Me.MenuItem1.Visible = True
 
-                            Me.old_MenuItem31.Visible = False
-                            Me.old_MenuItem20.Visible = True
-                            Me.old_Mnutreecompare.Visible = True
+                            Me.MenuItem31.Visible = False
+                            Me.MenuItem20.Visible = True
+                            Me.Mnutreecompare.Visible = True
 
                             Me.MnuButclearall.Visible = False
 
                         Else
-                            Me.old_MenuItem1.Visible = False
+                            Me.MenuItem1.Visible = False
 
-                            Me.old_MenuItem31.Visible = False
-                            Me.old_MenuItem20.Visible = False
-                            Me.old_Mnutreecompare.Visible = False
+                            Me.MenuItem31.Visible = False
+                            Me.MenuItem20.Visible = False
+                            Me.Mnutreecompare.Visible = False
 
                             ' Clear-all is offered only on a group node that has children.
                             If TreeView1.SelectedNode.Nodes.Count = 0 Then
@@ -573,28 +573,28 @@ Partial Public Class Form1
                         End If
                     End If
                 Else
-                    Me.old_MenuItem1.Visible = False
+                    Me.MenuItem1.Visible = False
 
-                    Me.old_MenuItem31.Visible = False
-                    Me.old_MenuItem20.Visible = False
-                    Me.old_Mnutreecompare.Visible = False
+                    Me.MenuItem31.Visible = False
+                    Me.MenuItem20.Visible = False
+                    Me.Mnutreecompare.Visible = False
                     Me.MnuButclearall.Visible = False
                 End If
 
             Else
-                Me.old_MenuItem1.Visible = False
+                Me.MenuItem1.Visible = False
 
-                Me.old_MenuItem31.Visible = False
-                Me.old_MenuItem20.Visible = False
-                Me.old_Mnutreecompare.Visible = False
+                Me.MenuItem31.Visible = False
+                Me.MenuItem20.Visible = False
+                Me.Mnutreecompare.Visible = False
                 Me.MnuButclearall.Visible = False
             End If
         Else
-            Me.old_MenuItem1.Visible = False
+            Me.MenuItem1.Visible = False
 
-            Me.old_MenuItem31.Visible = False
-            Me.old_MenuItem20.Visible = False
-            Me.old_Mnutreecompare.Visible = False
+            Me.MenuItem31.Visible = False
+            Me.MenuItem20.Visible = False
+            Me.Mnutreecompare.Visible = False
             Me.MnuButclearall.Visible = False
         End If
 

@@ -359,7 +359,7 @@ Partial Public Class Form1
         Return Nothing
     End Function
 
-    Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles old_MenuItem1.Activate
+    Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Activate
         ' The root and the two group nodes beneath it are structural and are never removed.
         If Not IsNothing(Me.TreeView1.SelectedNode) _
         AndAlso Me.TreeView1.SelectedNode IsNot Me.TreeView1.Nodes(0) _
@@ -416,7 +416,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub MenuItem31_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles old_MenuItem31.Activate
+    Private Sub MenuItem31_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem31.Activate
         Try
             ' The status shows Processing before the conversion starts, and any exception from
             ' SingleConvert is reported and traced here.

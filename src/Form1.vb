@@ -49,7 +49,7 @@ Partial Public Class Form1
   Friend WithEvents SFDB As System.Windows.Forms.SaveFileDialog
   Friend WithEvents MenuItem26 As System.Windows.Forms.MenuItem
   Friend WithEvents MenuItem2 As TD.SandBar.MenuBarItem
-  Friend WithEvents MenuItem1 As TD.SandBar.MenuButtonItem
+  Friend WithEvents old_MenuItem1 As TD.SandBar.MenuButtonItem
   Friend WithEvents MenuItem28 As System.Windows.Forms.MenuItem
   Friend WithEvents MenuItem22 As System.Windows.Forms.MenuItem
   Friend WithEvents ContextMenu1 As TD.SandBar.ContextMenuBarItem
@@ -70,10 +70,10 @@ Partial Public Class Form1
   Friend WithEvents CheckBox6 As System.Windows.Forms.CheckBox
   Friend WithEvents ChkboxSVGZ As System.Windows.Forms.CheckBox
   Friend WithEvents LinkLabel5 As System.Windows.Forms.LinkLabel
-  Friend WithEvents old_MenuItem1 As TD.SandBar.MenuButtonItem
-  Friend WithEvents old_MenuItem31 As TD.SandBar.MenuButtonItem
-  Friend WithEvents old_MenuItem20 As TD.SandBar.MenuButtonItem
-  Friend WithEvents old_Mnutreecompare As TD.SandBar.MenuButtonItem
+  Friend WithEvents MenuItem1 As TD.SandBar.MenuButtonItem
+  Friend WithEvents MenuItem31 As TD.SandBar.MenuButtonItem
+  Friend WithEvents MenuItem20 As TD.SandBar.MenuButtonItem
+  Friend WithEvents Mnutreecompare As TD.SandBar.MenuButtonItem
   Friend WithEvents old_MenuItem7 As TD.SandBar.MenuBarItem
   Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
   Friend WithEvents old_MenuItem9 As TD.SandBar.MenuBarItem
@@ -94,9 +94,9 @@ Partial Public Class Form1
   Friend WithEvents MenuItem21 As TD.SandBar.MenuButtonItem
   Friend WithEvents MenuItem29 As TD.SandBar.MenuButtonItem
   Friend WithEvents MenuItem30 As TD.SandBar.MenuButtonItem
-  Friend WithEvents MenuItem31 As TD.SandBar.MenuButtonItem
-  Friend WithEvents MenuItem20 As TD.SandBar.MenuButtonItem
-  Friend WithEvents Mnutreecompare As TD.SandBar.MenuButtonItem
+  Friend WithEvents old_MenuItem31 As TD.SandBar.MenuButtonItem
+  Friend WithEvents old_MenuItem20 As TD.SandBar.MenuButtonItem
+  Friend WithEvents old_Mnutreecompare As TD.SandBar.MenuButtonItem
   Friend WithEvents ToolBar1 As TD.SandBar.ToolBar
   Friend WithEvents ImLnew As System.Windows.Forms.ImageList
   Friend WithEvents tbbOpenFile As TD.SandBar.ButtonItem

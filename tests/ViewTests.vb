@@ -136,7 +136,7 @@ Public Class ViewTests
 
             ' Right-click > View Source on an SVGZ: unzipped into ~tmpb.xml.
             Dim n As TreeNode = OutputNode(f, svgz)
-            RightClick(f, n, f.old_MenuItem20)
+            RightClick(f, n, f.MenuItem20)
             tmp = Path.Combine(dir, "~tmpb.xml")
             t = Tab(f, "b(svgsource)")
             Assert.Contains("xlink:href=""two.htm""", File.ReadAllText(tmp))
@@ -175,7 +175,7 @@ Public Class ViewTests
             Assert.True(ShowsPicture(views(1)))
             all.Close()
 
-            RightClick(f, f.TreeView1.Nodes(0).Nodes(1).Nodes(0), f.old_Mnutreecompare)
+            RightClick(f, f.TreeView1.Nodes(0).Nodes(1).Nodes(0), f.Mnutreecompare)
             Dim one As VBCGM.Form2 = Application.OpenForms.OfType(Of VBCGM.Form2).Single()
             Assert.Equal({"a.cgm", "a.svg"}, one.Panel1.Controls.OfType(Of Label).Select(Function(l) l.Text).ToArray())
             one.Close()
