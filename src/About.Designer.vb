@@ -18,14 +18,14 @@ Partial Class About
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
     Friend WithEvents Label2 As System.Windows.Forms.Label
-    Friend WithEvents lblverison As System.Windows.Forms.Label
+    Friend WithEvents lblversion As System.Windows.Forms.Label
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents lbldev As System.Windows.Forms.Label
     Friend WithEvents Timer1 As System.Windows.Forms.Timer
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(About))
-        Me.lblverison = New System.Windows.Forms.Label
+        Me.lblversion = New System.Windows.Forms.Label
         Me.Label2 = New System.Windows.Forms.Label
         Me.Panel1 = New System.Windows.Forms.Panel
         Me.lbldev = New System.Windows.Forms.Label
@@ -33,15 +33,15 @@ Partial Class About
         Me.Panel1.SuspendLayout()
         Me.SuspendLayout()
         '
-        'lblverison
+        'lblversion
         '
-        Me.lblverison.BackColor = System.Drawing.Color.Transparent
-        Me.lblverison.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lblverison.Location = New System.Drawing.Point(304, 168)
-        Me.lblverison.Name = "lblverison"
-        Me.lblverison.Size = New System.Drawing.Size(152, 32)
-        Me.lblverison.TabIndex = 0
-        Me.lblverison.TextAlign = System.Drawing.ContentAlignment.TopRight
+        Me.lblversion.BackColor = System.Drawing.Color.Transparent
+        Me.lblversion.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblversion.Location = New System.Drawing.Point(304, 168)
+        Me.lblversion.Name = "lblversion"
+        Me.lblversion.Size = New System.Drawing.Size(152, 32)
+        Me.lblversion.TabIndex = 0
+        Me.lblversion.TextAlign = System.Drawing.ContentAlignment.TopRight
         '
         'Label2
         '
@@ -83,7 +83,7 @@ Partial Class About
         Me.ControlBox = False
         Me.Controls.Add(Me.Panel1)
         Me.Controls.Add(Me.Label2)
-        Me.Controls.Add(Me.lblverison)
+        Me.Controls.Add(Me.lblversion)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Name = "About"

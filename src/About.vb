@@ -10,7 +10,7 @@ Public Class About
 
     End Sub
 
-    Private Sub About_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Panel1.Click, lblverison.Click, MyBase.Click
+    Private Sub About_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Panel1.Click, lblversion.Click, MyBase.Click
         Me.Close()
     End Sub
 
@@ -22,7 +22,7 @@ Public Class About
     Private Sub About_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Version is read only here, so callers must set it before the form loads; later changes
         ' are not shown.
-        Me.lblverison.Text = "Version: " & Version
+        Me.lblversion.Text = "Version: " & Version
 
         Me.lbldev.Text = vbNewLine & vbNewLine & "Development Team:" & vbNewLine & " Alex Morgan" & vbNewLine & " Dana Whitfield" & vbNewLine & " Chris ""CJ"" Jensen" & vbNewLine & " Pat Lindqvist" & vbNewLine & " Robin Hale" & vbNewLine & " Terry N. Ashford" & vbNewLine & vbNewLine & "Support Services:" & vbNewLine & " Jamie Forrest" & vbNewLine & " Casey Norland" & vbNewLine & " Morgan Tillery" & vbNewLine & " Avery Quinn"
         Timer1.Start()

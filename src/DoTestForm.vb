@@ -138,16 +138,16 @@ Public Class DoTestForm
             Timer1.Stop()
             Exit Sub
         End If
-        Dim la As Boolean = False
+        Dim failure As Boolean = False
         Dim ts As TimeSpan
         Dim Runningtime As New TimeSpan(0, 0, secRun)
         ts = Date.Now.Subtract(started)
-        If ts > Runningtime Then la = True
+        If ts > Runningtime Then failure = True
         ' Passing False reads the heap size without forcing a collection on every tick.
-        If GC.GetTotalMemory((False)) > memToRun Then la = True
+        If GC.GetTotalMemory((False)) > memToRun Then failure = True
 
         ' IsAlive is checked again because the thread may end between the checks.
-        If la And t.IsAlive Then
+        If failure And t.IsAlive Then
             Timer1.Stop()
             t.Abort()
             GC.Collect()

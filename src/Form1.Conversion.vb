@@ -143,26 +143,26 @@ Partial Public Class Form1
                     ' When svgz is set, only files above the size threshold are compressed.
                     ' Otherwise every output is compressed.
                     If svgz = True Then
-                        Dim myWriter As New System.IO.FileStream(OutputFile, IO.FileMode.Open, IO.FileAccess.Read)
+                        Dim myReader As New System.IO.FileStream(OutputFile, IO.FileMode.Open, IO.FileAccess.Read)
                         Dim mySize As Integer
                         ' The "/" operator yields a Double, and assigning it to an Integer rounds
                         ' it. 1536 bytes gives 1.5, which rounds to 2 KB. That value is compared
                         ' with svgzsize.
-                        mySize = myWriter.Length / 1024
+                        mySize = myReader.Length / 1024
 
                         Try
                             If mySize > svgzsize Then
                                 Dim myzip As New ICSharpCode.SharpZipLib.GZip.GZipOutputStream(System.IO.File.Create(System.IO.Path.ChangeExtension(OutputFile, ".svgz")))
                                 Try
-                                    Dim buffer(myWriter.Length - 1) As Byte
-                                    myWriter.Read(buffer, 0, buffer.Length)
+                                    Dim buffer(myReader.Length - 1) As Byte
+                                    myReader.Read(buffer, 0, buffer.Length)
                                     myzip.Write(buffer, 0, buffer.Length)
                                 Finally
                                     myzip.Close()
                                 End Try
                             End If
                         Finally
-                            myWriter.Close()
+                            myReader.Close()
                         End Try
                         ' The original is deleted only after both streams are closed. OutputFile
                         ' then names the .svgz, so the tree and the preview use the compressed
@@ -177,13 +177,13 @@ Partial Public Class Form1
                         Dim myzip As New ICSharpCode.SharpZipLib.GZip.GZipOutputStream(System.IO.File.Create(System.IO.Path.ChangeExtension(OutputFile, ".svgz")))
 
                         Try
-                            Dim myWriter As System.IO.FileStream = System.IO.File.OpenRead(OutputFile)
+                            Dim myReader As System.IO.FileStream = System.IO.File.OpenRead(OutputFile)
                             Try
-                                Dim buffer(myWriter.Length - 1) As Byte
-                                myWriter.Read(buffer, 0, buffer.Length)
+                                Dim buffer(myReader.Length - 1) As Byte
+                                myReader.Read(buffer, 0, buffer.Length)
                                 myzip.Write(buffer, 0, buffer.Length)
                             Finally
-                                myWriter.Close()
+                                myReader.Close()
                             End Try
                         Finally
                             myzip.Close()
@@ -197,16 +197,16 @@ Partial Public Class Form1
             End If
 
 
-            Dim passtonumb As New ArrayList
+            Dim pass As New ArrayList
             ' The name is rebuilt with .cgm so it matches the input node text searched in
             ' updateTreeNode.
-            passtonumb.Add(System.IO.Path.GetFileNameWithoutExtension(OutputFile) & ".cgm")
-            passtonumb.Add(converter)
+            pass.Add(System.IO.Path.GetFileNameWithoutExtension(OutputFile) & ".cgm")
+            pass.Add(converter)
 
-            passtonumb.Add(OutputFile)
+            pass.Add(OutputFile)
             ' BeginInvoke runs the tree update on the thread that owns the form. The list order
             ' (input name, converter, output path) must match pass(0), pass(1) and pass(2).
-            Dim anasync As IAsyncResult = Me.BeginInvoke(updateTreehandle, New Object() {passtonumb})
+            Dim anasync As IAsyncResult = Me.BeginInvoke(updateTreehandle, New Object() {pass})
             LogIt("Conversion Completed Successfully")
         Else
             LogIt("Error during conversion: " & mystring)

@@ -19,7 +19,7 @@ Partial Public Class Form1
     Private Sub CheckVersion()
         'this routine checks for a new version out and informs the user
         Dim log, lastdate As String
-        Dim urlgrab As String
+        Dim outdated As String
         Dim tempdate As DateTime
         Dim config1 As config
         Dim itemcount As Integer = 0
@@ -168,9 +168,9 @@ Partial Public Class Form1
             config1 = New config(Path.Combine(Application.StartupPath, "config.xml"))
 
             ' Between online checks, the result cached by the last check decides what is shown.
-            urlgrab = config1.GetValue("outdated")
+            outdated = config1.GetValue("outdated")
 
-            If urlgrab = "y" Then
+            If outdated = "y" Then
                 Dim vlink As String = config1.GetValue("updatelink")
                 If Not vlink = "" Then
                     VERSIONLINK = vlink

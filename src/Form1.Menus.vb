@@ -518,10 +518,7 @@ Partial Public Class Form1
         _inTree = True
     End Sub
 
-    ''' <summary>
-    ''' This handler is bound to MouseLeave, whatever its name suggests.
-    ''' </summary>
-    Private Sub TreeView1_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles TreeView1.MouseLeave
+    Private Sub TreeView1_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TreeView1.MouseLeave
         _inTree = False
     End Sub
 
@@ -621,7 +618,7 @@ Partial Public Class Form1
         System.Diagnostics.Process.Start("xdg-open", """" & System.Configuration.ConfigurationSettings.AppSettings("HelpUrl") & """")
     End Sub
 
-    Private Sub DCtree_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DCtree.VisibleChanged, DCoptions.VisibleChanged, DockControl3.VisibleChanged
+    Private Sub DCtree_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DCtree.VisibleChanged, DCoptions.VisibleChanged, DockControl3.VisibleChanged
         ' Sender is late-bound. Any failure while reading Parent.Collapsed or setting fonts is
         ' ignored.
         Try

@@ -373,7 +373,7 @@ Partial Public Class Form1
 
 #End Region
 
-    Private Sub MenuItem9_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuItem9.Activate
+    Private Sub Close_All_Tabs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuItem9.Activate
         ' Tabs are collected first and removed in a second loop, so Documents is not changed while
         ' it is being enumerated.
         Dim removal As New ArrayList
@@ -402,8 +402,8 @@ Partial Public Class Form1
     End Sub
 
     Private Sub MenuItem18_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem18.Activate
-        Dim aboutbox As New DCH()
-        aboutbox.ShowDialog()
+        Dim myform As New DCH()
+        myform.ShowDialog()
     End Sub
 
     Private Sub MenuItem16_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem16.Activate

@@ -160,7 +160,7 @@ Partial Public Class Form1
   Friend WithEvents b2 As System.Windows.Forms.LinkLabel
   Friend WithEvents b3 As System.Windows.Forms.LinkLabel
 
-#Region "변수"
+#Region "Variables"
   ''' <summary>
   ''' Const values are copied into callers at compile time, so other assemblies keep the old string
   ''' until they are rebuilt.

@@ -184,17 +184,17 @@ Public Class cmenu
     Private Function Save() As Boolean
         ' Commits edits still in the fields, so the node being edited is saved too.
         UpdateItem()
-        Dim x As Boolean = False
+        Dim pathChosen As Boolean = False
         Dim d As New Xml.XmlDocument
-        ' Holding Ctrl forces Save As even when a file name is known. x records that a new path
-        ' was chosen, so the settings file is updated only in that case.
+        ' Holding Ctrl forces Save As even when a file name is known. pathChosen records that a new
+        ' path was chosen, so the settings file is updated only in that case.
         If myFileName = "" OrElse ModifierKeys = Keys.Control Then
             ' The label is restored here because the Ctrl key-up may be missed while the dialog
             ' has focus.
             If ModifierKeys = Keys.Control Then Button1.Text = _oldSaveText
             If SaveFileDialog1.ShowDialog = DialogResult.OK Then
                 myFileName = SaveFileDialog1.FileName
-                x = True
+                pathChosen = True
             Else
                 ' A cancelled dialog returns False, and EnsureItsSaved passes that on, so close,
                 ' load or new is abandoned.
@@ -206,7 +206,7 @@ Public Class cmenu
         e.SetAttribute("id", "myCustomMenu")
         d.Save(myFileName)
         fileModified = False
-        If x Then
+        If pathChosen Then
             Dim c As New config(configFileName)
             c.SetValue("ContextMenu", myFileName)
             c.Complete()

@@ -94,7 +94,7 @@ Public Class MenuTests
             Dim about = Function() Application.OpenForms.OfType(Of VBCGM.About)().SingleOrDefault()
             TestHost.Click(f.MenuItem29)
             Dim box As VBCGM.About = about()
-            Assert.Equal("Version: " & Application.ProductVersion, box.lblverison.Text)
+            Assert.Equal("Version: " & Application.ProductVersion, box.lblversion.Text)
             ' The version the program itself reports, without the source revision.
             Assert.Equal("1.0.0", GetType(VBCGM.About).Assembly.GetCustomAttributes(GetType(Reflection.AssemblyInformationalVersionAttribute), False).Cast(Of Reflection.AssemblyInformationalVersionAttribute).Single().InformationalVersion)
             Dim top As Integer = box.lbldev.Top
