@@ -206,7 +206,7 @@ Partial Public Class Form1
             pass.Add(OutputFile)
             ' BeginInvoke runs the tree update on the thread that owns the form. The list order
             ' (input name, converter, output path) must match pass(0), pass(1) and pass(2).
-            Dim anasync As IAsyncResult = Me.BeginInvoke(updateTreehandle, New Object() {pass})
+            Me.BeginInvoke(updateTreehandle, New Object() {pass})
             LogIt("Conversion Completed Successfully")
         Else
             LogIt("Error during conversion: " & mystring)
@@ -336,10 +336,10 @@ Partial Public Class Form1
             HandleCommandLine()
 
             Dim myRenderer As New WhidbeyRenderer()
-            myRenderer.BackgroundGradientColor1 = System.Drawing.Color.FromArgb(CType(255, Byte), CType(255, Byte), CType(204, Byte), CType(0, Byte))
-            myRenderer.ToolBarGradientColor1 = System.Drawing.Color.FromArgb(CType(255, Byte), CType(255, Byte), CType(204, Byte), CType(0, Byte))
-            myRenderer.BackgroundGradientColor2 = System.Drawing.Color.FromArgb(CType(255, Byte), CType(255, Byte), CType(51, Byte), CType(0, Byte))
-            myRenderer.ToolBarGradientColor2 = System.Drawing.Color.FromArgb(CType(255, Byte), CType(255, Byte), CType(51, Byte), CType(0, Byte))
+            myRenderer.BackgroundGradientColor1 = System.Drawing.Color.FromArgb(255, 255, 204, 0)
+            myRenderer.ToolBarGradientColor1 = System.Drawing.Color.FromArgb(255, 255, 204, 0)
+            myRenderer.BackgroundGradientColor2 = System.Drawing.Color.FromArgb(255, 255, 51, 0)
+            myRenderer.ToolBarGradientColor2 = System.Drawing.Color.FromArgb(255, 255, 51, 0)
 
             SandBarManager1.Renderer = myRenderer
 

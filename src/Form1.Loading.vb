@@ -79,7 +79,6 @@ Partial Public Class Form1
 
             Try
                 'check the RSS feed
-                Dim output As DateTime
                 ' The feed address comes from the UpgradeRSS application setting.
                 Dim RSS As New Xml.XmlTextReader(System.Configuration.ConfigurationSettings.AppSettings("UpgradeRSS"))
                 ' No resolver means DTDs and external entities in the feed are not fetched.
@@ -127,10 +126,6 @@ Partial Public Class Form1
                     End If
                 End While
 
-                'get date of release
-                output = VERSIONDATE
-
-
                 'comparing output date to the current date
                 'they are more current right now
                 lastdateArray = outputdate.Split("/"c)
@@ -140,7 +135,7 @@ Partial Public Class Form1
 
                 ' A release dated on or before this build's VERSIONDATE means the software is
                 ' current.
-                If temp_date <= output Then
+                If temp_date <= VERSIONDATE Then
                     config1 = New config(Path.Combine(Application.StartupPath, "config.xml"))
                     config1.SetValue("lastupdatecheck", Date.Now.ToString("M/d/yyyy", Globalization.CultureInfo.InvariantCulture))
                     config1.SetValue("outdated", "n")

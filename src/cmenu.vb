@@ -31,10 +31,9 @@ Public Class cmenu
         Inherits MenuNode
     End Class
     ''' <summary>
-    ''' Display text for separator nodes: eight copies of one character. It is stored as Object, so
-    ''' uses need CStr.
+    ''' Display text for separator nodes: eight copies of one character.
     ''' </summary>
-    Private Shared sepTitle As Object = New String(ChrW(2014), 8)
+    Private Shared sepTitle As String = New String(ChrW(2014), 8)
 
 #End Region
 
@@ -97,7 +96,7 @@ Public Class cmenu
             Case "separator"
                 Dim Sep As New MenuSeparatorNode
                 Dim SepTreeNode As New TreeNode
-                SepTreeNode.Text = CStr(sepTitle)
+                SepTreeNode.Text = sepTitle
                 SepTreeNode.ImageIndex = 0
                 SepTreeNode.SelectedImageIndex = 0
                 SepTreeNode.Tag = Sep
@@ -257,7 +256,7 @@ Public Class cmenu
                 For Each n As TreeNode In node.Nodes
                     menuElem.AppendChild(RecursiveWrite(n, d))
                 Next
-                Return CType(menuElem, Xml.XmlElement)
+                Return menuElem
             End With
         ElseIf TypeOf (Menu) Is MenuItemNode Then
             With CType(Menu, MenuItemNode)
@@ -274,10 +273,10 @@ Public Class cmenu
                     itemElem.SetAttributeNode(attr)
                 End If
                 If .Action <> "" Then itemElem.SetAttribute("action", .Action)
-                Return CType(itemElem, Xml.XmlElement)
+                Return itemElem
             End With
         ElseIf TypeOf (Menu) Is MenuSeparatorNode Then
-            Return CType(d.CreateElement("separator"), Xml.XmlElement)
+            Return d.CreateElement("separator")
         End If
         Return Nothing
     End Function
@@ -338,7 +337,7 @@ Public Class cmenu
     Private Sub mniSep_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mniSep.Click
         Dim tnode As New TreeNode
         Dim Sep As New MenuSeparatorNode
-        tnode.Text = CStr(sepTitle)
+        tnode.Text = sepTitle
         tnode.Tag = Sep
         InsertNode(tnode)
     End Sub
