@@ -277,7 +277,7 @@ Partial Public Class Form1
                 If (TextBox1.MaxLength - TextBox1.TextLength) < 1000 Then
                     cutlength = TextBox1.TextLength * 0.75
                     temp = TextBox1.Text
-                    cutlength = temp.IndexOfAny(New Char() {ChrW(13), ChrW(10)}, cutlength)
+                    cutlength = temp.IndexOfAny(New Char() {ControlChars.Cr, ControlChars.Lf}, cutlength)
 
                     If cutlength < 0 Then
                         TextBox1.Text = String.Empty
@@ -572,7 +572,7 @@ Partial Public Class Form1
 
 
         InstallDir = Path.Combine(Application.StartupPath, "VBCGM.exe")
-        UninstallShell = BatName & " " & Chr(34) + InstallDir & Chr(34) & " " & Chr(34) & BatName & Chr(34)
+        UninstallShell = BatName & " " & ControlChars.Quote + InstallDir & ControlChars.Quote & " " & ControlChars.Quote & BatName & ControlChars.Quote
         Shell(UninstallShell, AppWinStyle.MinimizedFocus)
     End Sub
 

@@ -52,7 +52,7 @@ Partial Public Class Form1
     ''' .text are late-bound and work for either type.
     ''' </summary>
     Private Sub removeprjrecent(ByVal sender As Object)
-        If MessageBox.Show("File " & sender.tag & " does not exist." & Chr(13) & Chr(10) & "would you like to remove the link?", "File - Error", MessageBoxButtons.YesNo, MessageBoxIcon.Error) = DialogResult.Yes Then
+        If MessageBox.Show("File " & sender.tag & " does not exist." & vbCrLf & "would you like to remove the link?", "File - Error", MessageBoxButtons.YesNo, MessageBoxIcon.Error) = DialogResult.Yes Then
             Dim pathsettings As New config(Path.Combine(Application.StartupPath, "config.xml"))
             sender.tag = ""
             sender.text = ""
@@ -142,7 +142,7 @@ Partial Public Class Form1
                 Me.RecentFileAtTop(myfile.FullName)
             End If
         Else
-            If MessageBox.Show("File " & sender.tag & " does not exist." & Chr(13) & Chr(10) & "would you like to remove the link?", _
+            If MessageBox.Show("File " & sender.tag & " does not exist." & vbCrLf & "would you like to remove the link?", _
                 "File - Error", MessageBoxButtons.YesNo, MessageBoxIcon.Error) = DialogResult.Yes Then
                 sender.tag = ""
                 sender.text = ""
