@@ -1,8 +1,8 @@
 Imports System.Xml
 
 ''' <summary>
-''' The conversion jobs J5-J12 and J18 through Form1: CGM files dropped on the Project tree (J4),
-''' then the toolbar or context menu, with the Options-tab settings the user sets.
+''' The conversion jobs through Form1: CGM files dropped on the Project tree, then the toolbar or
+''' context menu, with the Options-tab settings the user sets.
 ''' </summary>
 Public Class ConvertTests
 
@@ -53,7 +53,7 @@ Public Class ConvertTests
     End Function
 
     <Fact>
-    Sub J5_ConvertAllWritesSvgBesideEachCgmAndLogs()
+    Sub ConvertAllWritesSvgBesideEachCgmAndLogs()
         Dim dir As String = TestHost.NewFolder()
         Dim a As String = Write(dir, "a.cgm", Small()), b As String = Write(dir, "b.cgm", Small())
         Dim bad As String = Write(dir, "bad.cgm", Text.Encoding.ASCII.GetBytes("This is not a CGM file."))
@@ -91,7 +91,7 @@ Public Class ConvertTests
     End Sub
 
     <Fact>
-    Sub J6_ConvertSelectedConvertsThatFileAlone()
+    Sub ConvertSelectedConvertsThatFileAlone()
         Dim dir As String = TestHost.NewFolder()
         Dim a As String = Write(dir, "a.cgm", Small()), b As String = Write(dir, "b.cgm", Small())
         Dim f As VBCGM.Form1 = TestHost.StartForm1()
@@ -110,7 +110,7 @@ Public Class ConvertTests
     End Sub
 
     <Fact>
-    Sub J7_StopAbortsTheRunningConversionAndClearsTheQueue()
+    Sub StopAbortsTheRunningConversionAndClearsTheQueue()
         Dim dir As String = TestHost.NewFolder()
         Dim slow As String = Write(dir, "slow.cgm", Circles(150000)), b As String = Write(dir, "b.cgm", Small())
         Dim f As VBCGM.Form1 = TestHost.StartForm1()
@@ -138,7 +138,7 @@ Public Class ConvertTests
     End Sub
 
     <Fact>
-    Sub J8_ConversionOverTheTimeoutIsAbortedAndLoggedInItsOwnFolder()
+    Sub ConversionOverTheTimeoutIsAbortedAndLoggedInItsOwnFolder()
         Dim dir As String = TestHost.NewFolder(), dir2 As String = TestHost.NewFolder()
         Dim slow As String = Write(dir, "slow.cgm", Circles(400000)), b As String = Write(dir2, "b.cgm", Small())
         Dim f As VBCGM.Form1 = TestHost.StartForm1()
@@ -171,7 +171,7 @@ Public Class ConvertTests
     End Sub
 
     <Fact>
-    Sub J9_ViewportTranslationFitsTheDrawingIntoTheViewport()
+    Sub ViewportTranslationFitsTheDrawingIntoTheViewport()
         Dim dir As String = TestHost.NewFolder()
         Dim a As String = Write(dir, "a.cgm", Small())
         Dim f As VBCGM.Form1 = TestHost.StartForm1()
@@ -195,7 +195,7 @@ Public Class ConvertTests
     End Sub
 
     <Fact>
-    Sub J10_SvgzIsWrittenAndThresholdModeCompressesOnlyLargeFiles()
+    Sub SvgzIsWrittenAndThresholdModeCompressesOnlyLargeFiles()
         Dim dir As String = TestHost.NewFolder()
         Dim a As String = Write(dir, "a.cgm", Small())
         Dim f As VBCGM.Form1 = TestHost.StartForm1()
@@ -240,7 +240,7 @@ Public Class ConvertTests
     End Function
 
     <Fact>
-    Sub J11_FiltersChosenInDchAreAppliedInTheirOrderWithFilenameAndSeed()
+    Sub FiltersChosenInDchAreAppliedInTheirOrderWithFilenameAndSeed()
         Dim dir As String = TestHost.NewFolder()
         Dim a As String = Write(dir, "a.cgm", Small())
         Dim filters As String = Path.Combine(Application.StartupPath, "filters")
@@ -325,7 +325,7 @@ Public Class ConvertTests
     End Sub
 
     <Fact>
-    Sub J12_MenuMadeInTheEditorIsAddedToEachSvg()
+    Sub MenuMadeInTheEditorIsAddedToEachSvg()
         Dim dir As String = TestHost.NewFolder()
         Dim a As String = Write(dir, "a.cgm", Small()), b As String = Write(dir, "b.cgm", Small())
         Dim menu As String = Path.Combine(dir, "menu.xml")
@@ -450,7 +450,7 @@ Public Class ConvertTests
     End Sub
 
     <Fact>
-    Sub J18_DebugModeListsTheCgmElementsUnderTheInputNode()
+    Sub DebugModeListsTheCgmElementsUnderTheInputNode()
         Dim dir As String = TestHost.NewFolder()
         Dim a As String = Write(dir, "a.cgm", Small())
         Dim f As VBCGM.Form1 = TestHost.StartForm1()

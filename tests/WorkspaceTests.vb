@@ -3,7 +3,7 @@ Imports VBCGM.Tests.UiHelp
 Public Class WorkspaceTests
 
     <Fact>
-    Sub J2_AddCgmFilesSkipsDuplicatesAndUpdatesRecentFiles()
+    Sub AddCgmFilesSkipsDuplicatesAndUpdatesRecentFiles()
         Dim d As String = TestHost.NewFolder()
         Dim a As String = Touch(d, "a.cgm"), b As String = Touch(d, "b.cgm4")
         Using New Saved(ConfigPath())
@@ -24,7 +24,7 @@ Public Class WorkspaceTests
     End Sub
 
     <Fact>
-    Sub J3_AddCgmFolderTakesItsCgmFilesOnce()
+    Sub AddCgmFolderTakesItsCgmFilesOnce()
         Dim d As String = TestHost.NewFolder()
         Touch(d, "a.cgm") : Touch(d, "b.cgm4") : Touch(d, "c.txt")
         Dim f As VBCGM.Form1 = TestHost.StartForm1()
@@ -42,7 +42,7 @@ Public Class WorkspaceTests
     End Sub
 
     <Fact>
-    Sub J4_DroppedCgmFilesGoUnderInput()
+    Sub DroppedCgmFilesGoUnderInput()
         Dim d As String = TestHost.NewFolder()
         Dim f As VBCGM.Form1 = TestHost.StartForm1()
         Try
@@ -55,7 +55,7 @@ Public Class WorkspaceTests
     End Sub
 
     <Fact>
-    Sub J16_WorkspaceSaveLoadRecentStartupAndCommandLine()
+    Sub WorkspaceSaveLoadRecentStartupAndCommandLine()
         Dim d As String = TestHost.NewFolder()
         Dim a As String = Touch(d, "a.cgm"), b As String = Touch(d, "b.cgm")
         Dim ws As String = Path.Combine(d, "ws.qsb"), ws2 As String = Path.Combine(d, "ws2.qsb")
@@ -144,7 +144,7 @@ Public Class WorkspaceTests
     End Function
 
     <Fact>
-    Sub J17_TreeContextMenuRemovesAndSpaceJumpsToOutput()
+    Sub TreeContextMenuRemovesAndSpaceJumpsToOutput()
         Dim d As String = TestHost.NewFolder()
         Dim f As VBCGM.Form1 = TestHost.StartForm1()
         Try
