@@ -28,18 +28,18 @@ Module BatchWorkspace
                 ' .cgm and .cgm4 in any case, as Add CGM takes them.
                 If fi.Extension.ToLower = ".cgm" OrElse fi.Extension.ToLower = ".cgm4" Then
                     If IO.File.Exists(fi.ToString) Then
-                        Dim td As New Form1.ListDisplay
-                        With td
+                        Dim item As New Form1.ListDisplay
+                        With item
                             .mypath = node.innertext
                             .myfilename = fi.Name
                             ' For example, C:\d\a.cgm gives C:\d\a.svg.
                             .outputpath = IO.Path.ChangeExtension(fi.FullName, ".svg")
                         End With
-                        Dim te As New TreeNode(fi.Name)
-                        te.Tag = td
-                        te.ImageIndex = 7
-                        te.SelectedImageIndex = 7
-                        tree.Nodes(0).Nodes(0).Nodes.Add(te)
+                        Dim tnode As New TreeNode(fi.Name)
+                        tnode.Tag = item
+                        tnode.ImageIndex = 7
+                        tnode.SelectedImageIndex = 7
+                        tree.Nodes(0).Nodes(0).Nodes.Add(tnode)
                     Else
                         ' One message per missing file, and loading carries on with the rest.
                         MessageBox.Show(System.IO.Path.GetFileName(fi.ToString) & " does not exist!", "File Loading Alert", MessageBoxButtons.OK, MessageBoxIcon.Error)

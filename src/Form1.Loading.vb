@@ -423,8 +423,8 @@ Partial Public Class Form1
                         tempfile = New FileInfo(myfilesEnumerator.Current)
 
                         'if we are here, then we have a cgm file not on the treeview
-                        Dim testWriteHere As New ListDisplay
-                        With testWriteHere
+                        Dim item As New ListDisplay
+                        With item
                             .mypath = myfilesEnumerator.Current
                             .myfilename = tempfile.Name
                             'replace file extension
@@ -433,7 +433,7 @@ Partial Public Class Form1
                         End With
 
                         Dim tnode As New TreeNode(tempfile.Name)
-                        tnode.Tag = testWriteHere
+                        tnode.Tag = item
                         tnode.ImageIndex = 7
                         tnode.SelectedImageIndex = 7
                         TreeView1.Nodes(0).Nodes(0).Nodes.Add(tnode)
@@ -502,8 +502,8 @@ Partial Public Class Form1
                         ' cgm or cgm4.
                         If tempfile.FullName.EndsWith("cgm") OrElse tempfile.FullName.ToLower.EndsWith("cgm4") OrElse tempfile.FullName.EndsWith("CGM") OrElse tempfile.FullName.ToLower.EndsWith("CGM4") Then
                             'if we are here, then we have a cgm file not on the treeview
-                            Dim testWriteHere As New Form1.ListDisplay
-                            With testWriteHere
+                            Dim item As New Form1.ListDisplay
+                            With item
                                 .mypath = myfilesEnumerator.Current
                                 .myfilename = tempfile.Name
                                 'replace file extension
@@ -511,7 +511,7 @@ Partial Public Class Form1
                             End With
 
                             Dim tnode As New TreeNode(tempfile.Name)
-                            tnode.Tag = testWriteHere
+                            tnode.Tag = item
                             tnode.ImageIndex = 7
                             tnode.SelectedImageIndex = 7
                             TreeView1.Nodes(0).Nodes(0).Nodes.Add(tnode)

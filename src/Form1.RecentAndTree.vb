@@ -124,9 +124,9 @@ Partial Public Class Form1
             Next
             If newfile = True Then
                 Dim myfile As New System.IO.FileInfo(sender.tag)
-                Dim refine As New ListDisplay
+                Dim item As New ListDisplay
                 Dim thisnode As TreeNode
-                With refine
+                With item
                     .mypath = sender.tag
                     .myfilename = myfile.Name
                     ' The output goes beside the source with an .svg extension, e.g. C:\d\a.cgm
@@ -135,7 +135,7 @@ Partial Public Class Form1
                 End With
 
                 thisnode = New TreeNode(myfile.Name)
-                thisnode.Tag = refine
+                thisnode.Tag = item
                 thisnode.ImageIndex = 7
                 thisnode.SelectedImageIndex = 7
                 Me.TreeView1.Nodes(0).Nodes(0).Nodes.Add(thisnode)
@@ -227,16 +227,16 @@ Partial Public Class Form1
             ' dropped files are skipped. Unlike the recent-file path, drops have no duplicate
             ' check and leave the recent list unchanged.
             If myfile.Extension.ToLower = ".cgm" OrElse myfile.Extension.ToLower = ".cgm4" Then
-                Dim refine As New ListDisplay
+                Dim item As New ListDisplay
                 Dim thisnode As TreeNode
-                With refine
+                With item
                     .mypath = fname
                     .myfilename = myfile.Name
                     .outputpath = Path.ChangeExtension(myfile.FullName, ".svg")
                 End With
 
                 thisnode = New TreeNode(myfile.Name)
-                thisnode.Tag = refine
+                thisnode.Tag = item
                 thisnode.ImageIndex = 7
                 thisnode.SelectedImageIndex = 7
                 Me.TreeView1.Nodes(0).Nodes(0).Nodes.Add(thisnode)
@@ -262,8 +262,8 @@ Partial Public Class Form1
             If TreeView1.SelectedNode.Parent Is TreeView1.Nodes(0).Nodes(1) Then
                 'Preview Files
                 Dim viewname As String = IO.Path.GetFileNameWithoutExtension(TreeView1.SelectedNode.Tag)
-                ' exist is an Integer, so True is stored as -1. Not -1 is 0, which tests False,
-                ' and Not 0 is -1, which tests True, so the If on 274 behaves like a Boolean test.
+                ' exist is an Integer, so True is stored as -1. Not -1 is 0, which tests False, and
+                ' Not 0 is -1, which tests True, so the If Not exist below behaves like a Boolean test.
                 Dim exist As Integer = 0
                 For Each dd As DockControl In Me.DocumentContainer1.Documents
                     ' SVG preview tabs are tagged with the full SVG path taken from the node's
