@@ -88,9 +88,9 @@ Public Class DCH
     End Sub
 
     Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
-        Dim x As New cmenu
-        x.ShowDialog()
-        x.Dispose()
+        Dim myform As New cmenu
+        myform.ShowDialog()
+        myform.Dispose()
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click

@@ -108,17 +108,17 @@ Partial Public Class Form1
         Try
             ' Decompress .svgz file into lock directory with the Name of the file with a prefixe of ~tmp and extension .xml
             Dim filename As String = System.IO.Path.GetFileNameWithoutExtension(TreeView1.SelectedNode.Tag)
-            Dim Ok As Boolean = False
+            Dim exist As Boolean = False
             Dim tmpDock As DockControl
             For Each tmpDock In DocumentContainer1.Documents
                 ' A preview tab is identified by its Tag. The Tag is the file name without
                 ' extension plus "(svgsource)", so files that differ only in extension share one
                 ' tab.
                 If tmpDock.Tag = filename & "(svgsource)" Then
-                    Ok = True
+                    exist = True
                 End If
             Next
-            If Not Ok Then ' Open preview in a new tab
+            If Not exist Then ' Open preview in a new tab
                 tb = New previewtab
                 tb.Text = filename
                 tb.Tag = filename & "(svgsource)"
@@ -148,11 +148,11 @@ Partial Public Class Form1
                     ' made or reading fails.
                     Try
                         mystream = System.IO.File.Create(IO.Path.Combine(System.IO.Path.GetDirectoryName(TreeView1.SelectedNode.Tag), "~tmp" & System.IO.Path.ChangeExtension(System.IO.Path.GetFileName(TreeView1.SelectedNode.Tag), "xml")))
-                        Dim data2(4095) As Byte
-                        Dim count As Integer = mystr.Read(data2, 0, data2.Length)
+                        Dim buffer(4095) As Byte
+                        Dim count As Integer = mystr.Read(buffer, 0, buffer.Length)
                         Do While count > 0
-                            mystream.Write(data2, 0, count)
-                            count = mystr.Read(data2, 0, data2.Length)
+                            mystream.Write(buffer, 0, count)
+                            count = mystr.Read(buffer, 0, buffer.Length)
                         Loop
                     Finally
                         mystr.Close()
@@ -194,14 +194,14 @@ Partial Public Class Form1
 
         Try
             filename = System.IO.Path.GetFileNameWithoutExtension(TreeView1.SelectedNode.Tag)
-            Dim Ok As Boolean = False ' Avoid opening 2 tab with the same filename
+            Dim exist As Boolean = False ' Avoid opening 2 tab with the same filename
             Dim tmpDock As DockControl
             For Each tmpDock In DocumentContainer1.Documents
                 If tmpDock.Tag = filename & "(svgsource)" Then
-                    Ok = True
+                    exist = True
                 End If
             Next
-            If Not ok Then ' Open preview in a new tab
+            If Not exist Then ' Open preview in a new tab
                 tb = New previewtab
                 Dim lock As String
                 Dim myxml As XmlDocument

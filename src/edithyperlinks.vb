@@ -14,21 +14,21 @@ Partial Public Class edithyperlinks
         Label1.Text = svgpath
         Try
             Dim sr As StreamReader = System.IO.File.OpenText(svgpath)
-            Dim test As String = sr.ReadToEnd()
+            Dim svgtext As String = sr.ReadToEnd()
             sr.Close()
             ' Kept before the scan, so the links listed before a failing one can still be edited.
             mypath = svgpath
-            mysvg = test
+            mysvg = svgtext
             Dim mypos As Integer = 0
             ' Each search resumes from the last value, so each attribute is listed once; the loop
             ' ends when IndexOf returns -1.
             Do
-                mypos = test.IndexOf("xlink:href", mypos)
+                mypos = svgtext.IndexOf("xlink:href", mypos)
                 If mypos > 0 Then
                     ' For xlink:href="a.htm" at index 10, the quote is at 21, so the value starts
                     ' at 22 and runs 5 characters.
-                    mypos = test.IndexOf(""""c, mypos) + 1
-                    ListBox1.Items.Add(New Hyper(test.Substring(mypos, test.IndexOf(""""c, mypos + 1) - mypos), mypos))
+                    mypos = svgtext.IndexOf(""""c, mypos) + 1
+                    ListBox1.Items.Add(New Hyper(svgtext.Substring(mypos, svgtext.IndexOf(""""c, mypos + 1) - mypos), mypos))
                 End If
             Loop Until mypos = -1
         Catch
@@ -76,14 +76,14 @@ Partial Public Class edithyperlinks
             ListBox1.Items.Clear()
             Try
                 Dim sr As StreamReader = System.IO.File.OpenText(mypath)
-                Dim test As String = sr.ReadToEnd()
+                Dim svgtext As String = sr.ReadToEnd()
                 sr.Close()
                 Dim mypos As Integer = 0
                 Do
-                    mypos = test.IndexOf("xlink:href", mypos)
+                    mypos = svgtext.IndexOf("xlink:href", mypos)
                     If mypos > 0 Then
-                        mypos = test.IndexOf(""""c, mypos) + 1
-                        ListBox1.Items.Add(New Hyper(test.Substring(mypos, test.IndexOf(""""c, mypos + 1) - mypos), mypos))
+                        mypos = svgtext.IndexOf(""""c, mypos) + 1
+                        ListBox1.Items.Add(New Hyper(svgtext.Substring(mypos, svgtext.IndexOf(""""c, mypos + 1) - mypos), mypos))
                     End If
                 Loop Until mypos = -1
             Catch
