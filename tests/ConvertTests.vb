@@ -1,8 +1,8 @@
 Imports System.Xml
 
 ''' <summary>
-''' The conversion jobs through Form1: CGM files dropped on the Project tree, then the toolbar or
-''' context menu, with the Options-tab settings the user sets.
+''' The conversion jobs J5-J12 and J18 through Form1: CGM files dropped on the Project tree (J4),
+''' then the toolbar or context menu, with the Options-tab settings the user sets.
 ''' </summary>
 Public Class ConvertTests
 
@@ -53,7 +53,7 @@ Public Class ConvertTests
     End Function
 
     <Fact>
-    Sub ConvertAllWritesSvgBesideEachCgmAndLogs()
+    Sub J5_ConvertAllWritesSvgBesideEachCgmAndLogs()
         Dim dir As String = TestHost.NewFolder()
         Dim a As String = Write(dir, "a.cgm", Small()), b As String = Write(dir, "b.cgm", Small())
         Dim bad As String = Write(dir, "bad.cgm", Text.Encoding.ASCII.GetBytes("This is not a CGM file."))
@@ -91,7 +91,7 @@ Public Class ConvertTests
     End Sub
 
     <Fact>
-    Sub ConvertSelectedConvertsThatFileAlone()
+    Sub J6_ConvertSelectedConvertsThatFileAlone()
         Dim dir As String = TestHost.NewFolder()
         Dim a As String = Write(dir, "a.cgm", Small()), b As String = Write(dir, "b.cgm", Small())
         Dim f As VBCGM.Form1 = TestHost.StartForm1()
@@ -110,7 +110,7 @@ Public Class ConvertTests
     End Sub
 
     <Fact>
-    Sub StopAbortsTheRunningConversionAndClearsTheQueue()
+    Sub J7_StopAbortsTheRunningConversionAndClearsTheQueue()
         Dim dir As String = TestHost.NewFolder()
         Dim slow As String = Write(dir, "slow.cgm", Circles(150000)), b As String = Write(dir, "b.cgm", Small())
         Dim f As VBCGM.Form1 = TestHost.StartForm1()
@@ -138,7 +138,7 @@ Public Class ConvertTests
     End Sub
 
     <Fact>
-    Sub ConversionOverTheTimeoutIsAbortedAndLoggedInItsOwnFolder()
+    Sub J8_ConversionOverTheTimeoutIsAbortedAndLoggedInItsOwnFolder()
         Dim dir As String = TestHost.NewFolder(), dir2 As String = TestHost.NewFolder()
         Dim slow As String = Write(dir, "slow.cgm", Circles(400000)), b As String = Write(dir2, "b.cgm", Small())
         Dim f As VBCGM.Form1 = TestHost.StartForm1()
@@ -171,7 +171,7 @@ Public Class ConvertTests
     End Sub
 
     <Fact>
-    Sub ViewportTranslationFitsTheDrawingIntoTheViewport()
+    Sub J9_ViewportTranslationFitsTheDrawingIntoTheViewport()
         Dim dir As String = TestHost.NewFolder()
         Dim a As String = Write(dir, "a.cgm", Small())
         Dim f As VBCGM.Form1 = TestHost.StartForm1()
@@ -195,7 +195,7 @@ Public Class ConvertTests
     End Sub
 
     <Fact>
-    Sub SvgzIsWrittenAndThresholdModeCompressesOnlyLargeFiles()
+    Sub J10_SvgzIsWrittenAndThresholdModeCompressesOnlyLargeFiles()
         Dim dir As String = TestHost.NewFolder()
         Dim a As String = Write(dir, "a.cgm", Small())
         Dim f As VBCGM.Form1 = TestHost.StartForm1()
@@ -240,7 +240,7 @@ Public Class ConvertTests
     End Function
 
     <Fact>
-    Sub FiltersChosenInDchAreAppliedInTheirOrderWithFilenameAndSeed()
+    Sub J11_FiltersChosenInDchAreAppliedInTheirOrderWithFilenameAndSeed()
         Dim dir As String = TestHost.NewFolder()
         Dim a As String = Write(dir, "a.cgm", Small())
         Dim filters As String = Path.Combine(Application.StartupPath, "filters")
@@ -325,7 +325,7 @@ Public Class ConvertTests
     End Sub
 
     <Fact>
-    Sub MenuMadeInTheEditorIsAddedToEachSvg()
+    Sub J12_MenuMadeInTheEditorIsAddedToEachSvg()
         Dim dir As String = TestHost.NewFolder()
         Dim a As String = Write(dir, "a.cgm", Small()), b As String = Write(dir, "b.cgm", Small())
         Dim menu As String = Path.Combine(dir, "menu.xml")
@@ -450,7 +450,7 @@ Public Class ConvertTests
     End Sub
 
     <Fact>
-    Sub DebugModeListsTheCgmElementsUnderTheInputNode()
+    Sub J18_DebugModeListsTheCgmElementsUnderTheInputNode()
         Dim dir As String = TestHost.NewFolder()
         Dim a As String = Write(dir, "a.cgm", Small())
         Dim f As VBCGM.Form1 = TestHost.StartForm1()

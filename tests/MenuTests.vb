@@ -3,7 +3,7 @@ Imports VBCGM.Tests.UiHelp
 Public Class MenuTests
 
     <Fact>
-    Sub ShowLogCloseTabsAndResetLayout()
+    Sub J19_ShowLogCloseTabsAndResetLayout()
         Dim d As String = TestHost.NewFolder()
         Using New Saved(Path.Combine(Application.StartupPath, "layout.xml"))
             File.Delete(Path.Combine(Application.StartupPath, "layout.xml"))
@@ -39,7 +39,7 @@ Public Class MenuTests
     End Sub
 
     <Fact>
-    Sub ExitWritesLayoutTheNextStartApplies()
+    Sub J19_ExitWritesLayoutTheNextStartApplies()
         Dim cwd As String = Environment.CurrentDirectory
         Using New Saved(Path.Combine(Application.StartupPath, "layout.xml"))
             ' Started from another folder: the layout still goes beside the program.
@@ -61,7 +61,7 @@ Public Class MenuTests
     End Sub
 
     <Fact>
-    Sub HelpAndWebLinksGoToXdgOpen()
+    Sub J20_HelpAndWebLinksGoToXdgOpen()
         Dim pdf As String = Path.Combine(Application.StartupPath, "QSVG help.pdf")
         Using opener As New FakeOpener()
             Dim forums As String = System.Configuration.ConfigurationManager.AppSettings("FormsUrl")
@@ -87,7 +87,7 @@ Public Class MenuTests
     End Sub
 
     <Fact>
-    Sub AboutShowsVersionScrollsAndClosesOnClickOrFocusLoss()
+    Sub J21_AboutShowsVersionScrollsAndClosesOnClickOrFocusLoss()
         Dim f As VBCGM.Form1 = TestHost.StartForm1()
         Dim opener As New FakeOpener()
         Try
@@ -116,7 +116,7 @@ Public Class MenuTests
     End Sub
 
     <Fact>
-    Sub ResultsTabListsTheItems()
+    Sub J24_ResultsTabListsTheItems()
         Using host As New Form()
             Dim tab As New VBCGM.resultstab(New ArrayList From {"a.svg", "b.svg"})
             tab.Dock = DockStyle.Fill
@@ -129,7 +129,7 @@ Public Class MenuTests
     End Sub
 
     <Fact>
-    Sub ActivationStaysRefusingAndStoresNothing()
+    Sub J25_ActivationStaysRefusingAndStoresNothing()
         Dim f As VBCGM.Form1 = TestHost.StartForm1()
         Assert.False(f.MenuItem30.Visible)
         Dim form As New VBCGM.activate()

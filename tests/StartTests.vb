@@ -1,7 +1,7 @@
 Public Class StartTests
 
     <Fact>
-    Sub StartShowsMainWindowAndStoresTrialExpiry()
+    Sub J1_StartShowsMainWindowAndStoresTrialExpiry()
         Dim key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("SOFTWARE\VELVEMEX\App")
         Dim before As Object = key.GetValue("ValueAdded")
         key.DeleteValue("ValueAdded", False)
@@ -23,7 +23,7 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Sub ExpiredTrialShowsDemoExpiredAndExits()
+    Sub J1_ExpiredTrialShowsDemoExpiredAndExits()
         Dim key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("SOFTWARE\VELVEMEX\App")
         Dim before As Object = key.GetValue("ValueAdded")
         Using opener As New UiHelp.FakeOpener()

@@ -1,8 +1,8 @@
 Imports System.Drawing
 
 ''' <summary>
-''' Previews, SVG source, compare, the link editor, the option dialogs and the conversion test
-''' viewer, each started as Form1 starts it.
+''' J8-J10, J13-J15, J18, J22, J23: previews, SVG source, compare, the link editor, the option
+''' dialogs and the conversion test viewer, each started as Form1 starts it.
 ''' </summary>
 Public Class ViewTests
 
@@ -23,7 +23,7 @@ Public Class ViewTests
         Return n
     End Function
 
-    ' A CGM dropped on the Project tree, as a user adds it; its Input node, selected.
+    ' A CGM dropped on the Project tree (J4's way in); its Input node, selected.
     Private Shared Function InputNode(ByVal f As VBCGM.Form1, ByVal cgmPath As String) As TreeNode
         Drop(f, cgmPath)
         f.TreeView1.SelectedNode = f.TreeView1.Nodes(0).Nodes(0).LastNode
@@ -51,7 +51,7 @@ Public Class ViewTests
     End Sub
 
     <Fact>
-    Sub PreviewTabForConvertedAndDoubleClickedFiles()
+    Sub J13_PreviewTabForConvertedAndDoubleClickedFiles()
         Dim dir As String = NewFolder()
         Dim cgm As String = Path.Combine(dir, "pic.cgm"), svg As String = Path.Combine(dir, "pic.svg")
         File.WriteAllBytes(cgm, CgmBytes)
@@ -105,7 +105,7 @@ Public Class ViewTests
     End Sub
 
     <Fact>
-    Sub SvgSourceShownFromTempCopyThatGoesWithTheTab()
+    Sub J14_SvgSourceShownFromTempCopyThatGoesWithTheTab()
         Dim dir As String = NewFolder()
         Dim svg As String = Path.Combine(dir, "a.svg"), svgz As String = Path.Combine(dir, "b.svgz")
         File.WriteAllText(svg, SvgText)
@@ -158,7 +158,7 @@ Public Class ViewTests
     End Sub
 
     <Fact>
-    Sub CompareShowsEachSvgBesideItsCgm()
+    Sub J15_CompareShowsEachSvgBesideItsCgm()
         Dim dir As String = NewFolder()
         Dim f As VBCGM.Form1 = StartForm1()
         Try
@@ -186,7 +186,7 @@ Public Class ViewTests
     End Sub
 
     <Fact>
-    Sub DynamicSvgEditorRewritesTheChangedLink()
+    Sub J22_DynamicSvgEditorRewritesTheChangedLink()
         Dim dir As String = NewFolder()
         Dim svg As String = Path.Combine(dir, "a.svg")
         File.WriteAllText(svg, SvgText)
@@ -258,7 +258,7 @@ Public Class ViewTests
     End Sub
 
     <Fact>
-    Sub ViewportDialogAcceptedOrCancelled()
+    Sub J9_ViewportDialogAcceptedOrCancelled()
         Dim f As VBCGM.Form1 = StartForm1()
         Dim shown As Decimal
         Try
@@ -284,7 +284,7 @@ Public Class ViewTests
     End Sub
 
     <Fact>
-    Sub SvgzDialogAcceptedOrCancelled()
+    Sub J10_SvgzDialogAcceptedOrCancelled()
         Dim f As VBCGM.Form1 = StartForm1()
         Try
             For Each ok As Boolean In {False, True}
@@ -309,7 +309,7 @@ Public Class ViewTests
     End Sub
 
     <Fact>
-    Sub OptionsDialogAcceptedOrCancelled()
+    Sub J18_OptionsDialogAcceptedOrCancelled()
         Dim cfg As String = Path.Combine(Application.StartupPath, "config.xml")
         Dim saved As Byte() = If(File.Exists(cfg), File.ReadAllBytes(cfg), Nothing)
         File.Delete(cfg)
@@ -336,7 +336,7 @@ Public Class ViewTests
     End Sub
 
     <Fact>
-    Sub MemoryAndTimeoutCombosCompleteFromTheirLists()
+    Sub J8_MemoryAndTimeoutCombosCompleteFromTheirLists()
         Dim f As VBCGM.Form1 = StartForm1()
         Try
             f.memcombo.Text = "25"
@@ -356,7 +356,7 @@ Public Class ViewTests
     End Sub
 
     <Fact>
-    Sub TestViewerShowsReferencePngAndConversion()
+    Sub J23_TestViewerShowsReferencePngAndConversion()
         Dim dir As String = NewFolder()
         File.WriteAllBytes(Path.Combine(dir, "d.cgm"), CgmBytes)
         File.WriteAllBytes(Path.Combine(dir, "e.cgm"), CgmFile.Picture(0, 0, 1000, 1000).Bytes()) ' no END METAFILE

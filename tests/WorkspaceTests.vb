@@ -3,7 +3,7 @@ Imports VBCGM.Tests.UiHelp
 Public Class WorkspaceTests
 
     <Fact>
-    Sub AddCgmFilesSkipsDuplicatesAndUpdatesRecentFiles()
+    Sub J2_AddCgmFilesSkipsDuplicatesAndUpdatesRecentFiles()
         Dim d As String = TestHost.NewFolder()
         Dim a As String = Touch(d, "a.cgm"), b As String = Touch(d, "b.cgm4")
         Using New Saved(ConfigPath())
@@ -24,7 +24,7 @@ Public Class WorkspaceTests
     End Sub
 
     <Fact>
-    Sub AddCgmFolderTakesItsCgmFilesOnce()
+    Sub J3_AddCgmFolderTakesItsCgmFilesOnce()
         Dim d As String = TestHost.NewFolder()
         Touch(d, "a.cgm") : Touch(d, "b.cgm4") : Touch(d, "c.txt")
         Dim f As VBCGM.Form1 = TestHost.StartForm1()
@@ -42,7 +42,7 @@ Public Class WorkspaceTests
     End Sub
 
     <Fact>
-    Sub DroppedCgmFilesGoUnderInput()
+    Sub J4_DroppedCgmFilesGoUnderInput()
         Dim d As String = TestHost.NewFolder()
         Dim f As VBCGM.Form1 = TestHost.StartForm1()
         Try
@@ -55,7 +55,7 @@ Public Class WorkspaceTests
     End Sub
 
     <Fact>
-    Sub WorkspaceSaveLoadRecentStartupAndCommandLine()
+    Sub J16_WorkspaceSaveLoadRecentStartupAndCommandLine()
         Dim d As String = TestHost.NewFolder()
         Dim a As String = Touch(d, "a.cgm"), b As String = Touch(d, "b.cgm")
         Dim ws As String = Path.Combine(d, "ws.qsb"), ws2 As String = Path.Combine(d, "ws2.qsb")
@@ -144,7 +144,7 @@ Public Class WorkspaceTests
     End Function
 
     <Fact>
-    Sub TreeContextMenuRemovesAndSpaceJumpsToOutput()
+    Sub J17_TreeContextMenuRemovesAndSpaceJumpsToOutput()
         Dim d As String = TestHost.NewFolder()
         Dim f As VBCGM.Form1 = TestHost.StartForm1()
         Try
