@@ -336,6 +336,13 @@ Partial Public Class Form1
                     Exit Sub
                 End If
 
+            Else
+                ' The ended worker's result line is still posted to the form. As after an abort,
+                ' the timer restarts after that line, so the next file starts on a later tick.
+                t = Nothing
+                Timer1.Stop()
+                Me.BeginInvoke(New MethodInvoker(AddressOf Timer1.Start))
+                Exit Sub
             End If
         End If
 
